@@ -1,0 +1,64 @@
+namespace CBIOS4NET
+{
+	public unsafe class RijndaelCryptKey
+	{
+		byte[] _key;
+		byte[] _IV;
+
+		public RijndaelCryptKey(byte[] Key,byte[] IV)  
+		{
+			// Only rejects the case where both are null; a single null key or IV is accepted.
+			if(Key == null && IV == null)
+				throw new CBIOSException(3);
+        
+			_key = Key;
+			_IV  = IV;
+		}
+
+		public virtual byte[] EncryptionKey 
+		{
+			get { return _key; }
+			set 
+			{
+				// Both setters accept only 16-byte arrays and throw CBIOSException with code 3 for
+				// any other length.
+				if (value.Length==16)
+				{
+					byte[] iv = InitializationVector;
+					if(value == null && iv == null)
+						throw new CBIOSException(3);
+                    
+					_key = value;
+				}
+				else
+					throw new CBIOSException(3);
+			}
+		}
+
+		public virtual byte[] InitializationVector 
+		{
+			get { return _IV; }
+			set
+			{ 
+				if (value.Length ==16)
+				{
+					if(EncryptionKey == null && value == null)
+						throw new CBIOSException(3);
+                    
+					_IV = value;
+				}
+				else
+					throw new CBIOSException(3);
+
+			}
+		}
+
+
+		void Validate(byte[] Key,byte[] IV)
+		{
+			if(Key == null && IV == null)
+				throw new CBIOSException(3);
+
+		}
+	}
+}

@@ -1,0 +1,56 @@
+Partial Class CanauxTV
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents CH59GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH08GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH58GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH09GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH57GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH10GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH56GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH11GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH55GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH12GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH54GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH13GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH53GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH14GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH52GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH15GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH51GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH16GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH50GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH17GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH49GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH18GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH48GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH20GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH47GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH21GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH46GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH22GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH45GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH23GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH44GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH24GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH43GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH25GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH42GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH27GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH41GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH28GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH40GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH29GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH39GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH30GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH38GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH31GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH32GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH36GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH26GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH35GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH33GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents CH34GrdBtnSecamL As System.Windows.Forms.Button
+    Friend WithEvents OnNameCH As System.Windows.Forms.CheckBox
+    Friend WithEvents OnImportCH As System.Windows.Forms.CheckBox
+End Class

@@ -1,0 +1,5 @@
+Partial Class EazyRFds
+    Partial Class ParamsDtDataTable
+
+    End Class
+End Class

@@ -1,0 +1,186 @@
+Option Strict On
+Option Infer On
+Imports PdfSharp.Drawing
+Partial Public Class GlobalForm
+    Inherits System.Windows.Forms.Form
+
+    'Constantes
+    Const dbl_COEF As Double = 0.72
+    Dim dbl_HeightMarge As Double
+    Dim dbl_HeightTitleTest As Double
+    Dim dbl_HeightLine As Double
+    Dim dbl_HeightZoneInfos As Double
+    Dim i_WidthZone As Integer
+    Dim dbl_PosX As Double
+    Dim dbl_PosY As Double
+    Const i_Height_BannerNS As Integer = 25
+    Public RapportVersion As String
+    Public RapportEvent As String
+    Public RapportClient As String
+    Public RapportVille As String
+    Public RapportDate As String
+    Public RapportContact As String
+    Public RapportTel As String
+    Public RapportEmail As String
+
+    ''' <summary>
+    '''Dessine l' en-tête du fichier PDF.
+    ''' </summary>
+    ''' <remarks></remarks>
+    Private Sub AddHeaderInfos(ByVal e As XGraphics)
+        Dim myBorderBox As XPen
+        Dim mySizeSousTitre As XSize
+        Dim myFontLabel As Font
+        Dim myFontValue As Font
+        Dim i_WidthLabel As Integer
+        Dim i_WidthValue As Integer
+        Dim strInfos As String
+        Dim myAlignLeft As XStringFormat
+        Dim myAlignTitle As XStringFormat
+        Dim myAlignLabel As XStringFormat
+        Dim i_NbLines As Integer
+        Dim i_HeightHeader As Integer
+        Dim myFontTitle As Font
+
+        'Box
+        myBorderBox = New XPen(Color.DarkGray, 1.5)
+        myFontLabel = New Font("Arial", 9.5F, FontStyle.Regular, GraphicsUnit.World)
+        myFontValue = New Font("Arial", 9.5F, FontStyle.Bold, GraphicsUnit.World)
+        i_WidthLabel = CInt(i_WidthZone / 2 - 20)
+        i_WidthValue = i_WidthZone - i_WidthLabel
+        strInfos = ""
+
+        myAlignLeft = New XStringFormat
+        myAlignTitle = New XStringFormat
+        myAlignLabel = New XStringFormat
+        i_NbLines = 0
+        i_HeightHeader = CInt(GetHeaderHeight(i_NbLines) * dbl_COEF)
+        myAlignLeft.LineAlignment = XLineAlignment.Near
+        myAlignLeft.Alignment = XStringAlignment.Near
+        myAlignTitle.LineAlignment = XLineAlignment.Near
+        myAlignLabel.LineAlignment = XLineAlignment.Near
+        myAlignLabel.Alignment = XStringAlignment.Near
+
+        If i_NbLines > 0 Then
+            i_HeightHeader = CInt(i_HeightHeader + dbl_HeightZoneInfos)
+            CheckNewPage(e, CInt(i_HeightHeader + dbl_HeightMarge), 0, False)
+            e.DrawRectangle(myBorderBox, dbl_PosX, dbl_PosY, i_WidthZone + 0, i_HeightHeader)
+
+            'Titre
+            If Len(ReportConfig.Current.Title) > 0 Then
+                myFontTitle = New Font("Arial", 14, FontStyle.Bold, GraphicsUnit.World)
+                strInfos = TruncateText(ReportConfig.Current.Title, e, myFontTitle, i_WidthZone - 10)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontTitle)
+                e.DrawString(strInfos, myFontTitle, XBrushes.Black, dbl_PosX + (i_WidthZone - mySizeSousTitre.Width) / 2, dbl_PosY + (dbl_HeightTitleTest - mySizeSousTitre.Height) / 2 + 1, myAlignTitle)
+                dbl_PosY += dbl_HeightTitleTest
+            End If
+
+            'Version
+            If Len(RapportVersion) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelVersion) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelVersion, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportVersion, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Evénement
+            If Len(RapportEvent) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelEvent) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelEvent, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportEvent, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Client
+            If Len(RapportClient) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelClient) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelClient, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportClient, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Ville
+            If Len(RapportVille) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelCity) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelCity, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportVille, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Date
+            If Len(RapportDate) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelDate) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelDate, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportDate, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Contact
+            If Len(RapportContact) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelContact) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelContact, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportContact, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Téléphone
+            If Len(RapportTel) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelPhone) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelPhone, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportTel, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            'Email
+            If Len(RapportEmail) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                If Len(ReportConfig.Current.LabelEmail) > 0 Then
+                    strInfos = TruncateText(ReportConfig.Current.LabelEmail, e, myFontLabel, i_WidthLabel - 5)
+                    mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
+                    e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
+                End If
+                strInfos = TruncateText(RapportEmail, e, myFontLabel, i_WidthValue - 5)
+                mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
+                e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
+                dbl_PosY += dbl_HeightLine
+            End If
+
+            dbl_PosY += dbl_HeightZoneInfos + dbl_HeightMarge
+        End If
+    End Sub
+
+End Class

@@ -1,0 +1,247 @@
+Partial Public Class MultiScenesForm
+    Inherits System.Windows.Forms.Form
+
+    'Scénario de l'interférence
+    Public Const MAXGRP As Integer = 64
+    Public mSelectGrp As GlobalForm.GroupeBand
+    Public mEazyRFDoc As EazyRFDoc
+    Public mGlobalForm As GlobalForm
+    Public mEzRFData As EzRFData
+    Public mScenesInterfFileFrm As MultiScInterfFile
+    Public mScenesInterfSceneFrm As MultiScInterfScène
+    Public mScenesInterfAutoFrm As MultiScInterfAuto
+    Public mSelectedPage As Integer
+    Public UndoIntrIndex As Integer 'index du tableaux des undo
+
+    Public SelectJour As Integer
+
+    ''' <summary>
+    ''' Redoes the next undo entry, then brings this form's buttons, day, group, sections, timeline,
+    ''' finished flags and interference lists in line with the redone state.
+    ''' </summary>
+    Private Sub RedoButton_Click(sender As Object, e As EventArgs)
+        Dim bCmdApp As Boolean = False
+        Dim bCmdSect As Boolean = False
+        Dim bCmdPerm As Boolean = False
+        Dim grpData As EzRFGrpData = Nothing
+        Dim sectData As EzRFSectData = Nothing
+        Dim bCmdGroupe As Boolean = False
+        Dim bCmdTimeline As Boolean = False
+        Dim timelineCount As Integer = 0
+        Dim timelinePos As Integer = 0
+        Dim insertSection As Boolean = False
+        Dim scenePhantom As Boolean = False
+        Dim bCmdSectTerminée As Boolean = False
+        Dim sectTerminée As Boolean = False
+        Dim bCmdInterf As Boolean = False
+        Dim interfType As Integer = 0
+        Dim interfFile As String = ""
+        Dim needReevaluation As Boolean = False
+        Dim bCmdAppTerminé As Boolean = False
+        Dim appTerminé As Boolean = False
+        Dim undoData As GlobalForm.UndoData
+        Dim selRow As Integer
+        Dim sceneGrp As EzRFGrpData
+
+        Me.InfoLabel.Text = Me.RedoInfoText
+
+        ' Every field of the entry being redone (UndoIndexPos + 1) is read before
+        ' RedoMenuItem_Click runs, so these values describe that entry whatever the redo call
+        ' changes. The day is clamped to MscJourDépart .. MscJourDépart + MscNbJours - 1; with a
+        ' start of 3 and 5 days, a stored day of 9 becomes 7.
+        Dim jour As Integer = Math.Max(mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).CurrentDay, mGlobalForm.MscJourDépart)
+        jour = Math.Min(jour, mGlobalForm.MscJourDépart + mGlobalForm.MscNbJours - 1)
+        needReevaluation = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).NeedReevaluation
+
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1002 Then
+            bCmdApp = True
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1012 Then
+            bCmdSect = True
+            undoData = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1)
+            ' The group and section are resolved before the redo so their timeline data can be
+            ' used afterwards.
+            grpData = CType(mGlobalForm.GetGroupBand(undoData.CurrentGrpNdx), GlobalForm.GroupeBand).mEzRFGrpData
+            sectData = CType(mGlobalForm.GetSectionBand(grpData.GrpBnd, undoData.CurrentSectNdx), GlobalForm.SectionBand).mEzRFSectData
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1023 Then
+            bCmdPerm = True
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1001 Then
+            bCmdGroupe = True
+            scenePhantom = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).ScenePhantom
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1011 Then
+            timelineCount = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).TimelineCount
+            timelinePos = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).TimelinePos
+            bCmdTimeline = True
+            insertSection = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).InsertSection
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2073 Then
+            bCmdSectTerminée = True
+            ' The entry's flag is negated before it is written to the checkbox and section data.
+            sectTerminée = Not mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).SectionTerminée
+        End If
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2069 Then
+            bCmdAppTerminé = True
+            ' The entry's flag is negated before it is written to the current device.
+            appTerminé = Not mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).AppareilTerminé
+        End If
+        ' Any of these five commands counts as an interference change.
+        If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2200 Or mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2202 Or mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2205 Or mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2211 Or mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 2210 Then
+            bCmdInterf = True
+            interfType = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).InterférencesType
+            interfFile = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).InterfOpenFileAfter
+        End If
+
+        ' Busy is cleared at the end only on the path without re-evaluation.
+        mGlobalForm.SetBusy(True)
+        mGlobalForm.RedoMenuItem_Click(sender, e)
+        UndoIntrIndex += 1
+
+        UndoButton.Enabled = mEazyRFDoc.UndoMenuItem.Enabled
+        UndoButton.ToolTipText = mEazyRFDoc.UndoMenuItem.Text
+        RedoButton.Enabled = False
+        RedoButton.Visible = False
+        RedoButton.Enabled = mEazyRFDoc.RedoMenuItem.Enabled
+        RedoButton.ToolTipText = mEazyRFDoc.RedoMenuItem.Text
+        RedoButton.Visible = True
+
+        VérifierSiSélectionAppMultiple()
+        mSelectGrp = mGlobalForm.mCurrentGroup
+        ' Section accessibility is recomputed only when the clamped day differs from the shown
+        ' one.
+        If jour <> SelectJour Then
+            SelectJour = jour
+            SetAllSectionsAccessibilityForCurrentDay()
+        End If
+
+        If bCmdSect Then
+            ' Sections with at least one timeline position shift the events after the group's
+            ' current event back by one.
+            If sectData.TimelinePos.Count > 0 Then
+                MoveSectionsEvent(grpData.CurrentEvent, -1)
+            End If
+        End If
+
+        If bCmdGroupe Then
+            mGlobalForm.mCurrentGroup.mEzRFGrpData.Title = Traduction.GetTexte(2134, "") & mGlobalForm.mEzRFData.mGroupes.Count.ToString
+            mGlobalForm.mCurrentGroup.TitleLabel.Text = mGlobalForm.mCurrentGroup.mEzRFGrpData.Title
+            mGlobalForm.mDetailForm.mCurrentGroup.TitleLabel.Text = mGlobalForm.mCurrentGroup.mEzRFGrpData.Title
+            mGlobalForm.mCurrentGroup.mEzRFGrpData.NbSectPerm = 1
+            UpdateGroupTitle()
+        End If
+        If scenePhantom Then
+            mGlobalForm.ScenePhantomGrp = mGlobalForm.mCurrentGroup.mEzRFGrpData
+        End If
+
+        If bCmdSectTerminée Then
+            SectTerminéCheckBox.Checked = sectTerminée
+            SectTerminéCheckBox.Refresh()
+            mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData.SectTerminé = sectTerminée
+        End If
+        If bCmdAppTerminé Then
+            mGlobalForm.mCurrentGroup.mCurrentSection.mCurrentApp.mEzRFAppData.AppTerminé = appTerminé
+        End If
+
+        If bCmdTimeline Then
+            If timelineCount > 0 Then
+                ' Events are shifted only while the current event is below MaxEvent. CurrentEvent
+                ' is still set to timelinePos either way.
+                If mGlobalForm.mCurrentGroup.mEzRFGrpData.CurrentEvent < mGlobalForm.mCurrentGroup.mEzRFGrpData.MaxEvent Then
+                    If insertSection Then
+                        MoveSectionsEventExceptSect(timelinePos, 1, mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData)
+                    Else
+                        MoveSectionsEvent(timelinePos, 1)
+                    End If
+                    ' The current section keeps exactly one timeline position, the redone one.
+                    mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData.TimelinePos.Clear()
+                    mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData.TimelinePos.Add(timelinePos)
+                End If
+                mGlobalForm.SetCurrentSection(mGlobalForm.mCurrentGroup.mCurrentSection)
+                mGlobalForm.mCurrentGroup.mEzRFGrpData.CurrentEvent = timelinePos
+            End If
+        End If
+
+        SetNbSectionsInGrp(mGlobalForm.mCurrentGroup.mEzRFGrpData)
+        SetPermanentAppsHeight(mSelectGrp.mEzRFGrpData)
+        LireFréquences()
+        mScenesInterfFileFrm.RefreshList()
+        GenerateDocAutoInterférences()
+        mScenesInterfAutoFrm.RefreshList()
+
+        If bCmdApp Or bCmdSect Or bCmdPerm Then
+            ' The scrollbar adjustment is scheduled with a shorter delay than the section update.
+            DelayStartSub.Start(AddressOf DelayedUpdateSections, 60)
+            DelayStartSub.Start(AddressOf AjusterDetailLabelScrollbars, 30)
+        End If
+        SelectUndoCurrentApp()
+
+        If bCmdInterf Then
+            selRow = -1
+            If interfType = 0 Then
+                ' The page is switched only when the current page has a non-blank name.
+                If InterfTabControl.mSelectedPage.Name.Trim <> "" Then
+                    InterfTabControl.TabPages(0).Select()
+                End If
+                InterfFileLabel.Text = interfFile
+                mScenesInterfFileFrm.RefreshList()
+                ' This assumes the grid has at least as many rows as the list after RefreshList.
+                For i As Integer = 0 To mGlobalForm.mInterférencesList.Count - 1
+                    mScenesInterfFileFrm.Grid.Item(0, i).Value = mGlobalForm.mInterférencesList(i).Selected
+                    If mGlobalForm.mInterférencesList(i).Selected Then
+                        ' When several rows are selected, the last one wins. It stays -1 when none
+                        ' is.
+                        selRow = i
+                    End If
+                Next
+                mScenesInterfFileFrm.UpdateSelection()
+                mGlobalForm.InterférencesFrm.LoadFile(interfFile)
+                ' 24 plus 20 per row, so a grid with 5 rows is 124 high.
+                mScenesInterfFileFrm.Grid.Height = 24 + mScenesInterfFileFrm.Grid.RowCount * 20
+                mScenesInterfFileFrm.AdjustSize()
+                mScenesInterfFileFrm.OldCurrentRow = -1
+                mScenesInterfFileFrm.SelectRow(selRow)
+            ElseIf interfType = 1 Then
+                If InterfTabControl.mSelectedPage.Name.Trim <> "" Then
+                    InterfTabControl.TabPages(1).Select()
+                End If
+                InterfFileLabel.Text = interfFile
+                mScenesInterfSceneFrm.RefreshList()
+                sceneGrp = mGlobalForm.mCurrentGroup.mEzRFGrpData
+                For j As Integer = 0 To sceneGrp.MyInterférencesList.Count - 1
+                    mScenesInterfSceneFrm.Grid.Item(0, j).Value = sceneGrp.MyInterférencesList(j).Selected
+                    If sceneGrp.MyInterférencesList(j).Selected Then
+                        selRow = j
+                    End If
+                Next
+                mScenesInterfSceneFrm.UpdateSelection()
+                mGlobalForm.InterférencesFrm.LoadFile(interfFile)
+                mScenesInterfSceneFrm.Grid.Height = 24 + mScenesInterfSceneFrm.Grid.RowCount * 20
+                mScenesInterfSceneFrm.AdjustSize()
+                mScenesInterfSceneFrm.OldCurrentRow = -1
+                mScenesInterfSceneFrm.SelectRow(selRow)
+            End If
+        End If
+
+        DisplayGrpSectInfos()
+
+        ' Group and timeline redos also need the groups redrawn, not only device, section and
+        ' permanent ones.
+        If bCmdApp Or bCmdSect Or bCmdPerm Or bCmdGroupe Or bCmdTimeline Then
+            DelayStartSub.Start(AddressOf DelayedUpdateGroups, 60)
+            DelayStartSub.Start(AddressOf AjusterDetailLabelScrollbars, 30)
+        End If
+
+        ' With a pending re-evaluation the method exits here, so RefreshDisplay and SetBusy(False)
+        ' below are skipped and the busy state set earlier stays on.
+        If needReevaluation Then
+            DelayStartSub.Start(AddressOf DelayedReevaluation, 50)
+            Exit Sub
+        End If
+
+        RefreshDisplay(True)
+        mGlobalForm.SetBusy(False)
+    End Sub
+
+End Class
