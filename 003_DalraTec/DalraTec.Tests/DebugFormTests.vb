@@ -6,7 +6,6 @@ Public Class DebugFormTests
     <Fact>
     Public Sub OpensAtComputedPositionAndDoubleClickClearsTheList()
         Using Frm As New DebugForm
-            Frm.StartPosition = FormStartPosition.Manual
             Frm.Show()
             Application.DoEvents()
             Dim Zone As Rectangle = Screen.PrimaryScreen.WorkingArea
