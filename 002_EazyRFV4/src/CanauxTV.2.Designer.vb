@@ -36,18 +36,18 @@ Partial Class CanauxTV
     Friend WithEvents OnCancel As System.Windows.Forms.Button
     Friend WithEvents CommandTextBand As RegisControlLibrary.TextBand
     Friend WithEvents StandardTextBand As RegisControlLibrary.TextBand
-    Friend WithEvents PALIBtn As RegisControlLibrary.TextButton
-    Friend WithEvents SECAMBtn As RegisControlLibrary.TextButton
-    Friend WithEvents PALBGBtn As RegisControlLibrary.TextButton
-    Friend WithEvents NTSCBtn As RegisControlLibrary.TextButton
+    Friend WithEvents BtnPALI As RegisControlLibrary.TextButton
+    Friend WithEvents BtnSECAML As RegisControlLibrary.TextButton
+    Friend WithEvents BtnPALBG As RegisControlLibrary.TextButton
+    Friend WithEvents BtnNTSC As RegisControlLibrary.TextButton
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents CH37GrdBtnPalBG As RegisControlLibrary.GradientButton
     Friend WithEvents CH37GrdBtnPalI As RegisControlLibrary.GradientButton
     Friend WithEvents CH37GrdBtnSecamL As RegisControlLibrary.GradientButton
-    Friend WithEvents DuplexGap10MHzSECAMLCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents PALBGCHGroupBox As MyControls.MyGroupBox
+    Friend WithEvents CheckDuplexGap10MHzSECAML As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelCanauxPALBG As MyControls.MyGroupBox
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents BloquerCanauxPALBGCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBloquerPALBG As System.Windows.Forms.CheckBox
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents CH02GrdBtnPalBG As RegisControlLibrary.GradientButton

@@ -11,8 +11,8 @@ Partial Class CanauxTV
     Friend WithEvents CH35GrdBtnPalBG As RegisControlLibrary.GradientButton
     Friend WithEvents CH33GrdBtnPalBG As RegisControlLibrary.GradientButton
     Friend WithEvents CH34GrdBtnPalBG As RegisControlLibrary.GradientButton
-    Friend WithEvents PALICHGroupBox As MyControls.MyGroupBox
-    Friend WithEvents BloquerCanauxPALICheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelCanauxPALI As MyControls.MyGroupBox
+    Friend WithEvents CheckBloquerPALI As System.Windows.Forms.CheckBox
     Friend WithEvents Label12 As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label
@@ -75,11 +75,11 @@ Partial Class CanauxTV
     Friend WithEvents CH35GrdBtnPalI As RegisControlLibrary.GradientButton
     Friend WithEvents CH33GrdBtnPalI As RegisControlLibrary.GradientButton
     Friend WithEvents CH34GrdBtnPalI As RegisControlLibrary.GradientButton
-    Friend WithEvents SECAMLCHGroupBox As MyControls.MyGroupBox
-    Friend WithEvents DuplexGapSECAML700CheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents BloquerCanauxSECAML700CheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents DuplexGapSECAMLCheckBox As System.Windows.Forms.CheckBox
-    Friend WithEvents BloquerCanauxSECAMLCheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents PanelCanauxSECAML As MyControls.MyGroupBox
+    Friend WithEvents CheckDuplexGapSECAML700 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBloquerSECAML700 As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckDuplexGapSECAML As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBloquerSECAML As System.Windows.Forms.CheckBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents CH69GrdBtnSecamL As RegisControlLibrary.GradientButton
     Friend WithEvents CH68GrdBtnSecamL As RegisControlLibrary.GradientButton

@@ -22,19 +22,19 @@ Partial Public Class CanauxTV
 
     Public InfosOptionsText As String
 
-    Public ChZoneTexte As DalraTec.ZoneTexte
+    Public ChZoneTexte As New DalraTec.ZoneTexte
 
     Private SECAML700Actif As Boolean
 
-    Private Sub CanauxTV_Load(sender As Object, e As EventArgs)
+    Private Sub CanauxTV_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         TooltipAide = New DalraTec.Tooltip()
         TooltipAide.InitialDelay = 0
         TooltipAide.AutoPopDelay = 10000
-        TooltipAide.BackColor1 = Color.FromArgb(220, 220, 230)
-        TooltipAide.BackColor2 = Color.FromArgb(245, 245, 250)
+        TooltipAide.GradientBeginColor = Color.FromArgb(220, 220, 230)
+        TooltipAide.GradientEndColor = Color.FromArgb(245, 245, 250)
         TooltipAide.BorderColor = SystemColors.ControlDark
-        TooltipAide.TitleColor = Color.FromArgb(0, 0, 0)
+        TooltipAide.TitleForeColor = Color.FromArgb(0, 0, 0)
         TooltipAide.TextColor = Color.FromArgb(32, 32, 32)
         TooltipAide.Image = Nothing
         TooltipAide.TextFont = New Font("", 8.25!, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
@@ -72,12 +72,10 @@ Partial Public Class CanauxTV
         CurrentBloquerCanauxPALBG = My.Settings.BloquerCanauxPALBG
         CurrentBloquerCanauxPALI = My.Settings.BloquerCanauxPALI
 
-        ' The SECAM L 700 fields and boxes are read only when SECAML700Actif is True; otherwise
-        ' they keep their current values.
-        If SECAML700Actif Then
-            CurrentBloquerCanauxSECAML700 = My.Settings.BloquerCanauxSECAML700
-            CurrentDuplexGapSECAML700 = My.Settings.DuplexGapSECAML700
-        End If
+        ' The SECAM L 700 fields are always read, so saving writes them back unchanged; their
+        ' boxes are set only when SECAML700Actif is True.
+        CurrentBloquerCanauxSECAML700 = My.Settings.BloquerCanauxSECAML700
+        CurrentDuplexGapSECAML700 = My.Settings.DuplexGapSECAML700
 
         CurrentBloquerCanauxSECAML = My.Settings.BloquerCanauxSECAML
         CurrentDuplexGapSECAML = My.Settings.DuplexGapSECAML
@@ -98,20 +96,19 @@ Partial Public Class CanauxTV
         CheckDuplexGapSECAML.Checked = CurrentDuplexGapSECAML
         CheckDuplexGapSECAML.Enabled = CurrentBloquerCanauxSECAML
         CheckDuplexGap10MHzSECAML.Checked = CurrentDuplexGap10MHzSECAML
-        ' The 10 MHz gap box is usable only when SECAM L locking is on and the saved 10 MHz option
-        ' is also set, so a box saved unchecked starts disabled.
-        CheckDuplexGap10MHzSECAML.Enabled = CurrentBloquerCanauxSECAML And CurrentDuplexGap10MHzSECAML
+        ' The 10 MHz gap box is usable only when SECAM L locking and the duplex gap are both on.
+        CheckDuplexGap10MHzSECAML.Enabled = CurrentBloquerCanauxSECAML And CurrentDuplexGapSECAML
 
         ' There is no Case Else: any other saved standard leaves every button unselected, every
         ' panel hidden and LabelInfos unchanged.
         Select Case CurrentStandardVideo
 
-            Case StandardVideo.NTSM
+            Case StandardVideo.NTSC
 
                 CurrentBtn = BtnNTSC
                 BtnNTSC.Selected = True
                 PanelNTSC.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalNTSC(My.Settings.CanalNTSC)) & mLangue.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = CStr(NomCanalNTSC(My.Settings.CanalNTSC)) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = True
 
             Case StandardVideo.PALBG
@@ -119,7 +116,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnPALBG
                 BtnPALBG.Selected = True
                 PanelPALBG.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALBG(My.Settings.CanalPALBG)) & mLangue.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALBG(My.Settings.CanalPALBG)) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = False
 
             Case StandardVideo.PALI
@@ -127,7 +124,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnPALI
                 BtnPALI.Selected = True
                 PanelPALI.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALI(My.Settings.CanalPALI)) & mLangue.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALI(My.Settings.CanalPALI)) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = False
 
             Case StandardVideo.SECAML
@@ -135,7 +132,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnSECAML
                 BtnSECAML.Selected = True
                 PanelSECAML.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalSECAML(My.Settings.CanalSECAML)) & mLangue.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = CStr(NomCanalSECAML(My.Settings.CanalSECAML)) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = True
 
         End Select
@@ -177,7 +174,7 @@ Partial Public Class CanauxTV
 
             Select Case CurrentStandardVideo
 
-                Case StandardVideo.NTSM
+                Case StandardVideo.NTSC
 
                     mOptionsForm.LabelAide.Text = ""
 
@@ -199,7 +196,7 @@ Partial Public Class CanauxTV
 
             Select Case CurrentStandardVideo
 
-                Case StandardVideo.NTSM
+                Case StandardVideo.NTSC
 
                     mOptionsForm.LabelAide.Text = ""
 

@@ -6,7 +6,7 @@ Partial Public Class ChTVForm
     Public CurrentBloquerCanauxPALBG As Boolean
 
 #Region "Affichage et remise à O du tableau des canaux PALBG"
-    Private Sub MAJ_Canaux_Tab_PALBG()
+    Private Sub AfficherCanauxTV_PALBG()
         Dim i As Integer
         Dim GroupBtnName As String
         Dim mItemCtrl As System.Windows.Forms.Control
@@ -16,7 +16,7 @@ Partial Public Class ChTVForm
         GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487038)
 
         'Remise à 0 de tous les canaux
-        For Each mItemCtrl In Me.Controls
+        For Each mItemCtrl In CanauxTVPALBGButtonsPan.Controls
             If TypeOf mItemCtrl Is RegisControlLibrary.GradientButton Then
                 GroupBtn = mItemCtrl
                 GroupBtn.mImagesList.Add(New RegisControlLibrary.ImageDefinition)
@@ -38,11 +38,11 @@ Partial Public Class ChTVForm
             GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487054) & CStr(i) & mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487064)
             ' Channel i lives at index i - 2, so channel 2 is index 0 and channel 61 is index 59;
             ' the array needs at least 60 slots.
-            CanauxTVPALBGChkBox(i - 2) = Me.Controls(GroupBtnName)
+            CanauxTVPALBGChkBox(i - 2) = CanauxTVPALBGButtonsPan.Controls(GroupBtnName)
         Next
         For i = 10 To 61
             GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487090) & CStr(i) & mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487098)
-            CanauxTVPALBGChkBox(i - 2) = Me.Controls(GroupBtnName)
+            CanauxTVPALBGChkBox(i - 2) = CanauxTVPALBGButtonsPan.Controls(GroupBtnName)
         Next
 
         'Détermination de la Zone Active du CH officiel

@@ -9,20 +9,20 @@ Partial Public Class ChTVForm
     Public CanauxTVPALIChkBox() As GradientButton
     Public CurrentBloquerCanauxPALI As Boolean
 
-    Private Sub DisplayCanauxTVPALI()
+    Private Sub AfficherCanauxTV_PALI()
         Dim i As Integer
         Dim CtrlName As String
         Dim CTrx As System.Windows.Forms.Control
         Dim GB As GradientButton
         Dim Item As CanalTV_PALI_Item
 
-        For Each CTrx In PALIPanel.Controls
+        For Each CTrx In CanauxTVPALIButtonsPan.Controls
             If Not (TypeOf CTrx Is GradientButton) Then Continue For
             GB = DirectCast(CTrx, GradientButton)
             ' Every setting below goes to entry 0, the tick image, which starts hidden.
             GB.mImagesList.Add(New ImageDefinition)
             GB.mImagesList(0).ImageX = My.Resources.Ok
-            GB.mImagesList(0).ImagePos = GeneralButton.ImgPosition.ImgC
+            GB.mImagesList(0).ImagePos = GeneralButton.ImgPosition.CenterEnable
             GB.mImagesList(0).ImageAllwaysEnabled = True
             GB.mImagesList(0).ImageDsp = False
             GB.mImagesList(0).ImageMarginH = 0
@@ -35,12 +35,12 @@ Partial Public Class ChTVForm
         ' Channels 2 to 9 and 10 to 61 build their control names from different parts.
         For i = 2 To 9
             CtrlName = EncodedStrings.Table.GetString(487140) & CStr(i) & EncodedStrings.Table.GetString(487150)
-            CanauxTVPALIChkBox(i - 2) = CType(PALIPanel.Controls(CtrlName), GradientButton)
+            CanauxTVPALIChkBox(i - 2) = CType(CanauxTVPALIButtonsPan.Controls(CtrlName), GradientButton)
         Next
 
         For i = 10 To 61
             CtrlName = EncodedStrings.Table.GetString(487174) & CStr(i) & EncodedStrings.Table.GetString(487182)
-            CanauxTVPALIChkBox(i - 2) = CType(PALIPanel.Controls(CtrlName), GradientButton)
+            CanauxTVPALIChkBox(i - 2) = CType(CanauxTVPALIButtonsPan.Controls(CtrlName), GradientButton)
         Next
 
         For i = 0 To CanauxData.PALI.CanauxSelection.Count - 1
@@ -91,8 +91,8 @@ Partial Public Class ChTVForm
                     CanauxTVPALIChkBox(i).mImagesList(0).ImageDsp = False
                 End If
                 If Not CBool(CanauxTVPALIChkBox(i).Tag) Then
-                    CanauxTVPALIChkBox(i).ColorStart = Color.White
-                    CanauxTVPALIChkBox(i).ColorEnd = Color.White
+                    CanauxTVPALIChkBox(i).GradientStartColor = Color.White
+                    CanauxTVPALIChkBox(i).GradientEndColor = Color.White
                     CanauxTVPALIChkBox(i).Tag = 1
                 End If
                 ' Under local channels a blocked button stays visible but cannot be clicked.

@@ -26,7 +26,7 @@ Partial Public Class ChTVForm
 
 #End Region
 
-    Private Sub AfficherCanauxTV_Standard()
+    Private Sub AfficherCanauxTV_SECAML()
         Dim Nom As String = ""
         Dim CanalTVIndex As Integer
         Dim TVStandard As CanalTV_SECAML_Item
@@ -43,7 +43,7 @@ Partial Public Class ChTVForm
                 b.mImagesList(0).ImageDsp = False
                 b.mImagesList(0).ImageMarginH = 0
                 b.mImagesList(0).ImageMarginV = 0
-                Me.ToolTipCanaux.SetToolTip(b, "")
+                Me.ToolTip1.SetToolTip(b, "")
                 If Not IsNothing(b.Image) Then
                     ' Tag 0 marks a channel as not local. The local pass below sets it to 1.
                     b.Image.Tag = 0
@@ -69,8 +69,8 @@ Partial Public Class ChTVForm
         ' array index fails.
         For CanalTVIndex = 0 To ModuleGeneral.Parametres.CanauxTVMasques.Count - 1
             TVStandard = ModuleGeneral.Parametres.CanauxTVMasques(CanalTVIndex)
-            Me.CanauxTVSECAMLChkBox(TVStandard.Canal - 2).GradientColorTop = CouleursCanaux.Selectionne
-            Me.CanauxTVSECAMLChkBox(TVStandard.Canal - 2).GradientColorBottom = CouleursCanaux.Selectionne
+            Me.CanauxTVSECAMLChkBox(TVStandard.Canal - 2).GradientStartColor = CouleursCanaux.Selectionne
+            Me.CanauxTVSECAMLChkBox(TVStandard.Canal - 2).GradientEndColor = CouleursCanaux.Selectionne
         Next
 
         ' Masked colours set above are overwritten here for every index from 19 up, because both
@@ -82,13 +82,13 @@ Partial Public Class ChTVForm
             If CanalTVIndex >= 19 Then
                 If TVStandard.Selected Then
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).mImagesList(0).ImageDsp = True
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorTop = CouleursCanaux.Selectionne
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorBottom = CouleursCanaux.Selectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientStartColor = CouleursCanaux.Selectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientEndColor = CouleursCanaux.Selectionne
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).Enabled = True
                 Else
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).mImagesList(0).ImageDsp = False
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorTop = CouleursCanaux.NonSelectionne
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorBottom = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientStartColor = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientEndColor = CouleursCanaux.NonSelectionne
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).Enabled = False
                 End If
 
@@ -96,16 +96,16 @@ Partial Public Class ChTVForm
                 ' channels 49 to 60.
                 If CanalTVIndex >= 47 And CanalTVIndex <= 58 And Me.CurrentBloquerCanauxSECAML Then
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).mImagesList(0).ImageDsp = False
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorTop = CouleursCanaux.NonSelectionne
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorBottom = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientStartColor = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientEndColor = CouleursCanaux.NonSelectionne
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).Enabled = False
                 End If
 
                 ' Slots 59 to 63 are channels 61 to 65.
                 If CanalTVIndex >= 59 And Me.CurrentBloquerCanauxSECAML Then
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).mImagesList(0).ImageDsp = False
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorTop = CouleursCanaux.NonSelectionne
-                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientColorBottom = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientStartColor = CouleursCanaux.NonSelectionne
+                    Me.CanauxTVSECAMLChkBox(CanalTVIndex).GradientEndColor = CouleursCanaux.NonSelectionne
                     Me.CanauxTVSECAMLChkBox(CanalTVIndex).Enabled = False
                 End If
 
@@ -134,7 +134,7 @@ Partial Public Class ChTVForm
                     ' The border and the local tag are set only on buttons that have an image.
                     If Not IsNothing(Me.CanauxTVSECAMLChkBox(CanalTVIndex).Image) Then
                         Me.CanauxTVSECAMLChkBox(CanalTVIndex).BorderColor = CouleursCanaux.Local
-                        Me.CanauxTVSECAMLChkBox(CanalTVIndex).BorderColorOver = CouleursCanaux.Local
+                        Me.CanauxTVSECAMLChkBox(CanalTVIndex).HoverBorderColor = CouleursCanaux.Local
                         Me.CanauxTVSECAMLChkBox(CanalTVIndex).Image.Tag = 1
                     End If
 
@@ -155,15 +155,15 @@ Partial Public Class ChTVForm
     ''' Clicking the standard already active exits early. CurrentBtn is Nothing before the first
     ''' choice.
     ''' </summary>
-    Private Sub TV_PALBG_Btn_Click(sender As Object, e As EventArgs)
+    Private Sub TV_PALBG_Btn_Click(sender As Object, e As EventArgs) Handles Btn_PALBG.Click
         If Not IsNothing(Me.CurrentBtn) Then
-            If Me.CurrentBtn.Equals(Me.TvStandByPALBGBtn) Then Exit Sub
+            If Me.CurrentBtn.Equals(Me.Btn_PALBG) Then Exit Sub
             Me.CurrentBtn.Selected = False
         End If
         Me.StandardVideoLbl.Text = Me.TitrePALBG
 
         '-- On sauvegarde le bouton qui devient actif
-        Me.CurrentBtn = Me.TvStandByPALBGBtn
+        Me.CurrentBtn = Me.Btn_PALBG
         Me.CurrentBtn.Selected = True
 
         Me.CurrentStandardVideo = StandardVideo.PALBG
@@ -177,15 +177,15 @@ Partial Public Class ChTVForm
         Me.UpdateNbCanauxLocaux()
     End Sub
 #Region "TV PAL I"
-    Private Sub TV_PALI_Btn_Click(sender As Object, e As EventArgs)
+    Private Sub TV_PALI_Btn_Click(sender As Object, e As EventArgs) Handles Btn_PALI.Click
         If Not IsNothing(Me.CurrentBtn) Then
-            If Me.CurrentBtn.Equals(Me.TvStandByPALIBtn) Then Exit Sub
+            If Me.CurrentBtn.Equals(Me.Btn_PALI) Then Exit Sub
             Me.CurrentBtn.Selected = False
         End If
         Me.StandardVideoLbl.Text = Me.TitrePALI
 
         '-- On sauvegarde le bouton qui devient actif
-        Me.CurrentBtn = Me.TvStandByPALIBtn
+        Me.CurrentBtn = Me.Btn_PALI
         Me.CurrentBtn.Selected = True
 
         Me.CurrentStandardVideo = StandardVideo.PALI
@@ -199,15 +199,15 @@ Partial Public Class ChTVForm
 #End Region
 
 #Region "TV NTSC"
-    Private Sub TV_NTSC_Btn_Click(sender As Object, e As EventArgs)
+    Private Sub TV_NTSC_Btn_Click(sender As Object, e As EventArgs) Handles Btn_NTSC.Click
         If Not IsNothing(Me.CurrentBtn) Then
-            If Me.CurrentBtn.Equals(Me.TvStandByNTSCBtn) Then Exit Sub
+            If Me.CurrentBtn.Equals(Me.Btn_NTSC) Then Exit Sub
             Me.CurrentBtn.Selected = False
         End If
         Me.StandardVideoLbl.Text = Me.TitreNTSC
 
         '-- On sauvegarde le bouton qui devient actif
-        Me.CurrentBtn = Me.TvStandByNTSCBtn
+        Me.CurrentBtn = Me.Btn_NTSC
         Me.CurrentBtn.Selected = True
 
         Me.CurrentStandardVideo = StandardVideo.NTSC
@@ -221,16 +221,16 @@ Partial Public Class ChTVForm
 #End Region
 
 #Region "TV SECAM + LL"
-    Private Sub TV_SECAML_Btn_Click(sender As Object, e As EventArgs)
+    Private Sub TV_SECAML_Btn_Click(sender As Object, e As EventArgs) Handles Btn_SECAML.Click
         '---- TV SECAML
         If Not IsNothing(Me.CurrentBtn) Then
-            If Me.CurrentBtn.Equals(Me.TvStandBySECAMLBtn) Then Exit Sub
+            If Me.CurrentBtn.Equals(Me.Btn_SECAML) Then Exit Sub
             Me.CurrentBtn.Selected = False
         End If
         Me.StandardVideoLbl.Text = Me.TitreSECAML
 
         '-- On sauvegarde le bouton qui devient actif
-        Me.CurrentBtn = Me.TvStandBySECAMLBtn
+        Me.CurrentBtn = Me.Btn_SECAML
         Me.CurrentBtn.Selected = True
 
         Me.CurrentStandardVideo = StandardVideo.SECAML

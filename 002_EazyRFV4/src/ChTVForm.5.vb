@@ -105,7 +105,7 @@ Partial Public Class ChTVForm
         NbAutres = 0
         NbTag1 = 0
 
-        InfosOptions.Text = Str(mGlobalForm.mCanauxTV_NTSC_ListLocal.Count) & CommonTxt(1711, "")
+        InfosOptions.Text = Str(mGlobalForm.mCanauxTV_NTSC_ListLocal.Count) & Langues.Courante.Texte(1711, "")
 
         ' When locked nothing is counted, so NbSel stays 0 and the summary is hidden.
         If (VerrouChkBox.Checked = False) Then
@@ -136,16 +136,16 @@ Partial Public Class ChTVForm
         ' puts a leading space before each number.
         If (NbSel = 1) Then
             If (NbTag1 <> 0) Then
-                TagWin.Text = CommonTxt(1461, "")
+                TagWin.Text = Langues.Courante.Texte(1461, "")
             Else
-                TagWin.Text = CommonTxt(1460, "")
+                TagWin.Text = Langues.Courante.Texte(1460, "")
             End If
         ElseIf ((NbAutres > 0) And (NbTag1 > 0)) Then
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, " / ") & Str(NbAutres) & " TV [BG] / " & Str(NbTag1) & CommonTxt(1463, " TV Ana.")
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, " / ") & Str(NbAutres) & " TV [BG] / " & Str(NbTag1) & Langues.Courante.Texte(1463, " TV Ana.")
         ElseIf (NbAutres <> 0) Then
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, "") & Str(NbAutres) & ""
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, "") & Str(NbAutres) & ""
         Else
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, "") & Str(NbTag1) & CommonTxt(1463, "")
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, "") & Str(NbTag1) & Langues.Courante.Texte(1463, "")
         End If
 
         WfgH1S8U2P9 = TagWin.Text
@@ -164,7 +164,7 @@ Partial Public Class ChTVForm
         NbTag1 = 0
 
         ' The shown count is eight less than the local list size.
-        InfosOptions.Text = Str(mGlobalForm.mCanauxTV_PALBG_ListLocal.Count - 8) & CommonTxt(1712, "")
+        InfosOptions.Text = Str(mGlobalForm.mCanauxTV_PALBG_ListLocal.Count - 8) & Langues.Courante.Texte(1712, "")
 
         ' Calcul du nb de chaînes activées
         If (VerrouChkBox.Checked = False) Then
@@ -191,16 +191,16 @@ Partial Public Class ChTVForm
 
         If (NbSel = 1) Then
             If (NbTag1 <> 0) Then
-                TagWin.Text = CommonTxt(1461, "")
+                TagWin.Text = Langues.Courante.Texte(1461, "")
             Else
-                TagWin.Text = CommonTxt(1460, "")
+                TagWin.Text = Langues.Courante.Texte(1460, "")
             End If
         ElseIf ((NbAutres > 0) And (NbTag1 > 0)) Then
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, " / ") & Str(NbAutres) & " TV [" & "B/G" & "] / " & Str(NbTag1) & CommonTxt(1463, " TV Ana.")
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, " / ") & Str(NbAutres) & " TV [" & "B/G" & "] / " & Str(NbTag1) & Langues.Courante.Texte(1463, " TV Ana.")
         ElseIf (NbAutres <> 0) Then
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, "") & Str(NbAutres) & ""
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, "") & Str(NbAutres) & ""
         Else
-            TagWin.Text = Str(NbSel) & CommonTxt(1462, "") & Str(NbTag1) & CommonTxt(1463, "")
+            TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, "") & Str(NbTag1) & Langues.Courante.Texte(1463, "")
         End If
 
         ' Saved only when at least one channel is selected.

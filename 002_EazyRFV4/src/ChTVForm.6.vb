@@ -15,8 +15,8 @@ Partial Public Class ChTVForm
     ''' </summary>
     Private Sub ButtonOuvrirFichierLocal_Click(ByVal e As Object, ByVal g As System.EventArgs)
         Dim NomFichier As String
-        If (ChoisirFichierCanaux(CurrentStandardVideo) = Windows.Forms.DialogResult.OK) Then
-            NomFichier = FichierCanauxChoisi()
+        If (OuvrirPath(CurrentStandardVideo) = Windows.Forms.DialogResult.OK) Then
+            NomFichier = OuvrirPath()
             ChargerCanauxLocaux(NomFichier)
         End If
     End Sub
@@ -26,14 +26,14 @@ Partial Public Class ChTVForm
     ''' </summary>
     Private Sub ChargerCanauxLocaux(ByVal e As String)
         Select Case CurrentStandardVideo
-            Case StandardVideo.NTSC_M
+            Case StandardVideo.NTSC
                 ChargerCanauxLocauxNTSC(e)
             Case StandardVideo.PALBG
                 ChargerCanauxLocauxPALBG(e)
             Case StandardVideo.PALI
-                ChargerCanauxLocauxPALI(e)
+                LoadMemCanauxPALI(e)
             Case StandardVideo.SECAML
-                ChargerCanauxLocauxSECAML(e)
+                LoadMemCanauxSECAML(e)
         End Select
 
     End Sub
@@ -69,11 +69,11 @@ Partial Public Class ChTVForm
             ' count means the flag is off and every row is treated as a channel.
             If (mCanauxTVDtDataTable.Rows.Count = 69) Then
                 CurrentBloquerCanauxNTSC = mCanauxTVDtDataTable(68).ImageDsp
-                CheckBoxBloquerCanauxNTSC.Checked = CurrentBloquerCanauxNTSC
+                Chk_BloquerCanauxNTSC.Checked = CurrentBloquerCanauxNTSC
                 mCanauxTVDtDataTable.Rows.RemoveAt(68)
             Else
                 CurrentBloquerCanauxNTSC = False
-                CheckBoxBloquerCanauxNTSC.Checked = False
+                Chk_BloquerCanauxNTSC.Checked = False
             End If
 
             CanauxTVChkBoxCount = mCanauxTVDtDataTable.Rows.Count - 1
@@ -89,20 +89,20 @@ Partial Public Class ChTVForm
                         CanauxTVChkBox(Index).mImagesList(0).ImageDsp = False
                     End Try
                     Try
-                        If (Not CanauxTVChkBox(Index).Tooltip.IsActive) Then
-                            CanauxTVChkBox(Index).Tooltip.Tag = mCanauxTVDtDataTable(Index).Tag
+                        If (Not CanauxTVChkBox(Index).mState.Locked) Then
+                            CanauxTVChkBox(Index).mState.Value = mCanauxTVDtDataTable(Index).Tag
                         End If
                     Catch ex As Exception
-                        If (Not CanauxTVChkBox(Index).Tooltip.IsActive) Then
-                            CanauxTVChkBox(Index).Tooltip.Tag = 0
+                        If (Not CanauxTVChkBox(Index).mState.Locked) Then
+                            CanauxTVChkBox(Index).mState.Value = 0
                         End If
                     End Try
                     ' A button whose tooltip is inactive ends up grey with tag 1, replacing any
                     ' tag read from the file. This step has to stay after the tag assignment.
-                    If (Not CanauxTVChkBox(Index).Tooltip.IsActive) Then
-                        CanauxTVChkBox(Index).BackColor = Color.Gray
-                        CanauxTVChkBox(Index).BackColor2 = Color.Gray
-                        CanauxTVChkBox(Index).Tooltip.Tag = 1
+                    If (Not CanauxTVChkBox(Index).mState.Locked) Then
+                        CanauxTVChkBox(Index).GradientStartColor = Color.Gray
+                        CanauxTVChkBox(Index).GradientEndColor = Color.Gray
+                        CanauxTVChkBox(Index).mState.Value = 1
                     End If
                     ' Sets the loaded image state as the reference value in ImageDspBefore.
                     CanauxTVChkBox(Index).mImagesList(0).ImageDspBefore = CanauxTVChkBox(Index).mImagesList(0).ImageDsp
@@ -125,7 +125,7 @@ Partial Public Class ChTVForm
         Else
             ' If the file is missing, only this message is shown. The label, lock flag and buttons
             ' are left unchanged.
-            MsgBox(Traduction.Texte(800, "") & e & Traduction.Texte(801, ""), MsgBoxStyle.OkOnly, "")
+            MsgBox(Langues.Courante.Texte(800, "") & e & Langues.Courante.Texte(801, ""), MsgBoxStyle.OkOnly, "")
         End If
 
     End Sub
@@ -157,11 +157,11 @@ Partial Public Class ChTVForm
             ' here but does not limit which buttons are updated.
             If (mCanauxTVDtDataTable.Rows.Count = 61) Then
                 CurrentBloquerCanauxPALBG = mCanauxTVDtDataTable(60).ImageDsp
-                CheckBoxBloquerCanauxPALBG.Checked = CurrentBloquerCanauxPALBG
+                Chk_BloquerCanauxPALBG.Checked = CurrentBloquerCanauxPALBG
                 mCanauxTVDtDataTable.Rows.RemoveAt(60)
             Else
                 CurrentBloquerCanauxPALBG = False
-                CheckBoxBloquerCanauxPALBG.Checked = False
+                Chk_BloquerCanauxPALBG.Checked = False
             End If
 
             CanauxTVChkBoxCount = mCanauxTVDtDataTable.Rows.Count - 1
@@ -178,18 +178,18 @@ Partial Public Class ChTVForm
                     CanauxTVPALBGChkBox(Index).mImagesList(0).ImageDsp = False
                 End Try
                 Try
-                    If (Not CanauxTVPALBGChkBox(Index).Tooltip.IsActive) Then
-                        CanauxTVPALBGChkBox(Index).Tooltip.Tag = mCanauxTVDtDataTable(Index).Tag
+                    If (Not CanauxTVPALBGChkBox(Index).mState.Locked) Then
+                        CanauxTVPALBGChkBox(Index).mState.Value = mCanauxTVDtDataTable(Index).Tag
                     End If
                 Catch ex As Exception
-                    If (Not CanauxTVPALBGChkBox(Index).Tooltip.IsActive) Then
-                        CanauxTVPALBGChkBox(Index).Tooltip.Tag = 0
+                    If (Not CanauxTVPALBGChkBox(Index).mState.Locked) Then
+                        CanauxTVPALBGChkBox(Index).mState.Value = 0
                     End If
                 End Try
-                If (Not CanauxTVPALBGChkBox(Index).Tooltip.IsActive) Then
-                    CanauxTVPALBGChkBox(Index).BackColor = Color.Gray
-                    CanauxTVPALBGChkBox(Index).BackColor2 = Color.Gray
-                    CanauxTVPALBGChkBox(Index).Tooltip.Tag = 1
+                If (Not CanauxTVPALBGChkBox(Index).mState.Locked) Then
+                    CanauxTVPALBGChkBox(Index).GradientStartColor = Color.Gray
+                    CanauxTVPALBGChkBox(Index).GradientEndColor = Color.Gray
+                    CanauxTVPALBGChkBox(Index).mState.Value = 1
                 End If
                 CanauxTVPALBGChkBox(Index).mImagesList(0).ImageDspBefore = CanauxTVPALBGChkBox(Index).mImagesList(0).ImageDsp
                 CanauxTVPALBGChkBox(Index).Refresh()
@@ -204,7 +204,7 @@ Partial Public Class ChTVForm
             AfficherCanauxPALBG()
             UpdateNbCanauxLocaux()
         Else
-            MsgBox(Traduction.Texte(800, "") & e & Traduction.Texte(801, ""), MsgBoxStyle.OkOnly, "")
+            MsgBox(Langues.Courante.Texte(800, "") & e & Langues.Courante.Texte(801, ""), MsgBoxStyle.OkOnly, "")
         End If
 
     End Sub

@@ -27,8 +27,8 @@ Partial Public Class ChTVForm
             lIndexStart = InStrRev(aPath, "", -1, CompareMethod.Binary)
             lText = Strings.Right(aPath, Len(aPath) - lIndexStart)
 
-            FichierTextBox.Text = lText
-            FichierTextBox.Visible = True
+            LabelFichierLocal.Text = lText
+            LabelFichierLocal.Visible = True
 
             ' The last file name is kept separately for each standard.
             mLastFileOpenCanauxPALI = lText
@@ -49,11 +49,11 @@ Partial Public Class ChTVForm
             ' count turns blocking off.
             If lTblCanauxPALI.Rows.Count = 61 Then
                 CurrentBloquerCanauxPALI = lTblCanauxPALI(60).Uplink
-                BloquerCanauxPALICheckBox.Checked = CurrentBloquerCanauxPALI
+                Chk_BloquerCanauxPALI.Checked = CurrentBloquerCanauxPALI
                 lTblCanauxPALI.Rows.RemoveAt(60)
             Else
                 CurrentBloquerCanauxPALI = False
-                BloquerCanauxPALICheckBox.Checked = False
+                Chk_BloquerCanauxPALI.Checked = False
             End If
 
             x = lTblCanauxPALI.Rows.Count - 1
@@ -88,8 +88,8 @@ Partial Public Class ChTVForm
 
                 ' Every unlocked button ends the load at state 1 with a transparent gradient.
                 If Not CanauxTVPALIChkBox(i).mState.Locked Then
-                    CanauxTVPALIChkBox(i).GradientColor1 = Color.Transparent
-                    CanauxTVPALIChkBox(i).GradientColor2 = Color.Transparent
+                    CanauxTVPALIChkBox(i).GradientStartColor = Color.Transparent
+                    CanauxTVPALIChkBox(i).GradientEndColor = Color.Transparent
                     CanauxTVPALIChkBox(i).mState.Value = 1
                 End If
 
@@ -109,7 +109,7 @@ Partial Public Class ChTVForm
 
             UpdateNbCanauxLocaux()
         Else
-            MsgBox(GetTextLangue(800, "") & aPath & GetTextLangue(801, ""), MsgBoxStyle.OkOnly, "")
+            MsgBox(Langues.Courante.Texte(800, "") & aPath & Langues.Courante.Texte(801, ""), MsgBoxStyle.OkOnly, "")
         End If
     End Sub
 #End Region
@@ -133,8 +133,8 @@ Partial Public Class ChTVForm
             lIndexStart = InStrRev(aPath, "", -1, CompareMethod.Binary)
             lText = Strings.Right(aPath, Len(aPath) - lIndexStart)
 
-            FichierTextBox.Text = lText
-            FichierTextBox.Visible = True
+            LabelFichierLocal.Text = lText
+            LabelFichierLocal.Visible = True
 
             mLastFileOpenCanauxSECAML = lText
 
@@ -151,12 +151,13 @@ Partial Public Class ChTVForm
 
             CurrentDuplexGapSECAML700 = False
 
-            ' Below 65 rows there is no settings row, so blocking is off and the duplex gap
-            ' box is checked. CurrentDuplexGapSECAML keeps its previous value here.
+            ' Below 65 rows there is no settings row, so blocking is off and the duplex gap is
+            ' on.
             If lTblCanauxSECAML.Rows.Count < 65 Then
                 CurrentBloquerCanauxSECAML = False
-                BloquerCanauxSECAMLCheckBox.Checked = False
-                DuplexGapSECAMLCheckBox.Checked = True
+                Chk_BloquerCanauxSECAML.Checked = False
+                CurrentDuplexGapSECAML = True
+                Chk_DuplexGapSECAML.Checked = True
             Else
                 ' Row 65 must be removed before row 64. Removing 64 first would shift the 700
                 ' row down into slot 64.
@@ -166,9 +167,10 @@ Partial Public Class ChTVForm
                 End If
 
                 CurrentBloquerCanauxSECAML = lTblCanauxSECAML(64).Uplink
-                BloquerCanauxSECAMLCheckBox.Checked = CurrentBloquerCanauxSECAML
+                Chk_BloquerCanauxSECAML.Checked = CurrentBloquerCanauxSECAML
                 ' The settings row stores the duplex gap option in its Disabled column.
                 CurrentDuplexGapSECAML = CBool(lTblCanauxSECAML(64).Disabled)
+                Chk_DuplexGapSECAML.Checked = CurrentDuplexGapSECAML
                 lTblCanauxSECAML.Rows.RemoveAt(64)
             End If
 
@@ -177,13 +179,13 @@ Partial Public Class ChTVForm
             If CurrentBloquerCanauxSECAML700 Then
                 CurrentBloquerCanauxSECAML = True
                 CurrentBloquerCanauxSECAML700 = False
-                BloquerCanauxSECAMLCheckBox.Checked = True
+                Chk_BloquerCanauxSECAML.Checked = True
             End If
 
             CurrentDuplexGap10MHzSECAML = False
 
             ' The duplex gap option can only be changed while blocking is on.
-            DuplexGapSECAMLCheckBox.Enabled = CurrentBloquerCanauxSECAML
+            Chk_DuplexGapSECAML.Enabled = CurrentBloquerCanauxSECAML
 
             x = lTblCanauxSECAML.Rows.Count - 1
 
@@ -217,8 +219,8 @@ Partial Public Class ChTVForm
                 End Try
 
                 If Not CanauxTVSECAMLChkBox(i).mState.Locked Then
-                    CanauxTVSECAMLChkBox(i).GradientColor1 = Color.Transparent
-                    CanauxTVSECAMLChkBox(i).GradientColor2 = Color.Transparent
+                    CanauxTVSECAMLChkBox(i).GradientStartColor = Color.Transparent
+                    CanauxTVSECAMLChkBox(i).GradientEndColor = Color.Transparent
                     CanauxTVSECAMLChkBox(i).mState.Value = 1
                 End If
 
@@ -237,14 +239,14 @@ Partial Public Class ChTVForm
 
             UpdateNbCanauxLocaux()
         Else
-            MsgBox(GetTextLangue(800, "") & aPath & GetTextLangue(801, ""), MsgBoxStyle.OkOnly, "")
+            MsgBox(Langues.Courante.Texte(800, "") & aPath & Langues.Courante.Texte(801, ""), MsgBoxStyle.OkOnly, "")
         End If
     End Sub
 #End Region
 
 
 #Region "Events Sub"
-    Private Sub OpenButton_Click(ByVal senders As Object, ByVal e As System.EventArgs)
+    Private Sub OpenButton_Click(ByVal senders As Object, ByVal e As System.EventArgs) Handles Btn_CanauxLocaux1.Click
         Dim lSelectedFileName As String
 
         ' A file is loaded only when the dialog returns OK. After loading, the document counts
@@ -264,14 +266,14 @@ Partial Public Class ChTVForm
     ''' Any standard not listed here is ignored and nothing is loaded.
     ''' </summary>
     Private Sub LoadMemCanaux(ByVal aPath As String)
-        If CurrentStandardVideo = StandardVideo.PALDK Then
-            LoadCanauxPALDK(aPath)
+        If CurrentStandardVideo = StandardVideo.NTSC Then
+            ChargerCanauxLocauxNTSC(aPath)
         ElseIf CurrentStandardVideo = StandardVideo.PALBG Then
-            LoadCanauxPALBG(aPath)
+            ChargerCanauxLocauxPALBG(aPath)
         ElseIf CurrentStandardVideo = StandardVideo.PALI Then
-            LoadCanauxPALI(aPath)
+            LoadMemCanauxPALI(aPath)
         ElseIf CurrentStandardVideo = StandardVideo.SECAML Then
-            LoadCanauxSECAML(aPath)
+            LoadMemCanauxSECAML(aPath)
         End If
     End Sub
 

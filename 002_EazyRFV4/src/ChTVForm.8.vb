@@ -14,11 +14,7 @@ Partial Public Class ChTVForm
     Friend WithEvents CH35GrdBtnPalBG As RegisControlLibrary.RegisButton
     Friend WithEvents CH33GrdBtnPalBG As RegisControlLibrary.RegisButton
     Friend WithEvents CH34GrdBtnPalBG As RegisControlLibrary.RegisButton
-    ''' <summary>
-    ''' Despite the CheckBox suffix this is a RegisButton, so it has no CheckBox.Checked and its
-    ''' state comes from RegisButton's own members.
-    ''' </summary>
-    Friend WithEvents BloquerCanauxPALICheckBox As RegisControlLibrary.RegisButton
+    Friend WithEvents Chk_BloquerCanauxPALI As System.Windows.Forms.CheckBox
     Friend WithEvents CliquezANLabelPALI As System.Windows.Forms.Label
     Friend WithEvents Label10 As System.Windows.Forms.Label
     Friend WithEvents Label11 As System.Windows.Forms.Label

@@ -11,20 +11,9 @@ Partial Public Class ChTVForm
     ''' channel selections for that standard. It then refreshes the lists and, at the end, marks the
     ''' list and the selection as unmodified.
     ''' </summary>
-    Private Sub ChangeStandard(ByVal e As Object, ByVal g As EventArgs)
+    Private Sub ChangeStandard(ByVal e As Object, ByVal g As EventArgs) Handles MyBase.Load
 
         Dim Index As Integer
-
-        Dim CurrentBloquerCanauxPALI As Boolean
-        Dim CurrentDuplexGapSECAML As Boolean
-        Dim CurrentBloquerCanauxPALBG As Boolean
-        Dim CurrentBloquerCanauxNTSC As Boolean
-        Dim CurrentBloquerCanauxSECAML As Boolean
-        Dim CurrentBloquerCanauxSECAML700 As Boolean
-        Dim CurrentDuplexGapSECAML700 As Boolean
-        Dim CurrentDuplexGap10MHzSECAML As Boolean
-
-        Dim CurrentStandardVideo As StandardVideo
 
         ' A new tooltip is built on every call and replaces the previous one.
         ToolTip = New DalraTec.Tooltip()
@@ -33,10 +22,10 @@ Partial Public Class ChTVForm
         ToolTip.GradientBeginColor = Color.FromArgb(220, 220, 230)
         ToolTip.GradientEndColor = Color.FromArgb(245, 245, 250)
         ToolTip.BorderColor = Color.Gray
-        ToolTip.ForeColor = Color.FromArgb(0, 0, 0)
+        ToolTip.TextColor = Color.FromArgb(0, 0, 0)
         ToolTip.TitleForeColor = Color.FromArgb(32, 32, 32)
         ToolTip.Image = Nothing
-        ToolTip.Font = New Font("", 8.25F, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+        ToolTip.TextFont = New Font("", 8.25F, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
         ToolTip.TitleFont = New Font("", 8.25F, FontStyle.Bold, GraphicsUnit.Point, CType(0, Byte))
         ToolTip.Location = DalraTec.ToolTipLocation.Bottom
         ToolTip.mZoneTexte = ChZoneTexte
@@ -53,15 +42,15 @@ Partial Public Class ChTVForm
         Btn_PALI.Selected = False
         Btn_SECAML.Selected = False
 
-        Panel_NTSC.Visible = False
-        Panel_PALBG.Visible = False
-        Panel_PALI.Visible = False
-        Panel_SECAML.Visible = False
+        CanauxTVNTSCButtonsPan.Visible = False
+        CanauxTVPALBGButtonsPan.Visible = False
+        CanauxTVPALIButtonsPan.Visible = False
+        CanauxTVSECAMLButtonsPan.Visible = False
 
-        ' Panel_NTSC is not repositioned; the other three panels share position (21, 34).
-        Panel_PALBG.Location = New Point(21, 34)
-        Panel_PALI.Location = New Point(21, 34)
-        Panel_SECAML.Location = New Point(21, 34)
+        ' CanauxTVNTSCButtonsPan is not repositioned; the other three panels share position (21, 34).
+        CanauxTVPALBGButtonsPan.Location = New Point(21, 34)
+        CanauxTVPALIButtonsPan.Location = New Point(21, 34)
+        CanauxTVSECAMLButtonsPan.Location = New Point(21, 34)
 
         CurrentBloquerCanauxNTSC = mGlobalForm.mBloquerCanauxNTSC
         CurrentBloquerCanauxPALBG = mGlobalForm.mBloquerCanauxPALBG
@@ -114,7 +103,7 @@ Partial Public Class ChTVForm
 
             CurrentBtn = Btn_NTSC
             Btn_NTSC.Selected = True
-            Panel_NTSC.Visible = True
+            CanauxTVNTSCButtonsPan.Visible = True
             ' Panel_Options is enabled only for NTSC and SECAM L.
             Panel_Options.Enabled = True
 
@@ -142,7 +131,7 @@ Partial Public Class ChTVForm
 
             CurrentBtn = Btn_PALBG
             Btn_PALBG.Selected = True
-            Panel_PALBG.Visible = True
+            CanauxTVPALBGButtonsPan.Visible = True
             Panel_Options.Enabled = False
 
             If (mGlobalForm.CanauxTVLocal) Then
@@ -163,7 +152,7 @@ Partial Public Class ChTVForm
 
             CurrentBtn = Btn_PALI
             Btn_PALI.Selected = True
-            Panel_PALI.Visible = True
+            CanauxTVPALIButtonsPan.Visible = True
             Panel_Options.Enabled = False
 
             If (mGlobalForm.CanauxTVLocal) Then
@@ -184,7 +173,7 @@ Partial Public Class ChTVForm
 
             CurrentBtn = Btn_SECAML
             Btn_SECAML.Selected = True
-            Panel_SECAML.Visible = True
+            CanauxTVSECAMLButtonsPan.Visible = True
             Panel_Options.Enabled = True
 
             If (mGlobalForm.CanauxTVLocal) Then
@@ -237,7 +226,7 @@ Partial Public Class ChTVForm
             Btn_CanauxLocaux1.Enabled = True
             Btn_CanauxLocaux2.Enabled = True
             Btn_CanauxLocaux3.Enabled = True
-            Label_FichierCanauxLocaux.Visible = True
+            LabelFichierLocal.Visible = True
             Btn_CanauxLocaux4.Enabled = True
 
         Else
@@ -262,7 +251,7 @@ Partial Public Class ChTVForm
             Btn_CanauxLocaux1.Enabled = False
             Btn_CanauxLocaux2.Enabled = False
             Btn_CanauxLocaux3.Enabled = False
-            Label_FichierCanauxLocaux.Visible = False
+            LabelFichierLocal.Visible = False
             Btn_CanauxLocaux4.Enabled = False
 
         End If
@@ -276,7 +265,7 @@ Partial Public Class ChTVForm
             AfficherCanauxTV_SECAML()
         End If
 
-        Label_FichierCanauxLocaux.Text = mGlobalForm.CanauxTVLocalFileName
+        LabelFichierLocal.Text = mGlobalForm.CanauxTVLocalFileName
 
         UpdateNbCanauxLocaux()
 

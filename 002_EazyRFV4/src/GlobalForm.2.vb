@@ -30,8 +30,8 @@ Partial Public Class GlobalForm
     Private Sub AddHeaderInfos(ByVal e As XGraphics)
         Dim myBorderBox As XPen
         Dim mySizeSousTitre As XSize
-        Dim myFontLabel As Font
-        Dim myFontValue As Font
+        Dim myFontLabel As XFont
+        Dim myFontValue As XFont
         Dim i_WidthLabel As Integer
         Dim i_WidthValue As Integer
         Dim strInfos As String
@@ -40,12 +40,12 @@ Partial Public Class GlobalForm
         Dim myAlignLabel As XStringFormat
         Dim i_NbLines As Integer
         Dim i_HeightHeader As Integer
-        Dim myFontTitle As Font
+        Dim myFontTitle As XFont
 
         'Box
-        myBorderBox = New XPen(Color.DarkGray, 1.5)
-        myFontLabel = New Font("Arial", 9.5F, FontStyle.Regular, GraphicsUnit.World)
-        myFontValue = New Font("Arial", 9.5F, FontStyle.Bold, GraphicsUnit.World)
+        myBorderBox = New XPen(XColors.DarkGray, 1.5)
+        myFontLabel = New XFont("Arial", 9.5, XFontStyle.Regular)
+        myFontValue = New XFont("Arial", 9.5, XFontStyle.Bold)
         i_WidthLabel = CInt(i_WidthZone / 2 - 20)
         i_WidthValue = i_WidthZone - i_WidthLabel
         strInfos = ""
@@ -68,7 +68,7 @@ Partial Public Class GlobalForm
 
             'Titre
             If Len(ReportConfig.Current.Title) > 0 Then
-                myFontTitle = New Font("Arial", 14, FontStyle.Bold, GraphicsUnit.World)
+                myFontTitle = New XFont("Arial", 14, XFontStyle.Bold)
                 strInfos = TruncateText(ReportConfig.Current.Title, e, myFontTitle, i_WidthZone - 10)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontTitle)
                 e.DrawString(strInfos, myFontTitle, XBrushes.Black, dbl_PosX + (i_WidthZone - mySizeSousTitre.Width) / 2, dbl_PosY + (dbl_HeightTitleTest - mySizeSousTitre.Height) / 2 + 1, myAlignTitle)
@@ -182,5 +182,17 @@ Partial Public Class GlobalForm
             dbl_PosY += dbl_HeightZoneInfos + dbl_HeightMarge
         End If
     End Sub
+
+    Private Function GetHeaderHeight(ByRef nbLines As Integer) As Double
+        Return 0
+    End Function
+
+    Private Sub CheckNewPage(ByVal e As XGraphics, ByVal hauteur As Integer, ByVal marge As Integer, ByVal forcer As Boolean)
+    End Sub
+
+    Private Function TruncateText(ByVal s As String, ByVal e As XGraphics, ByVal f As XFont, ByVal maxWidth As Integer) As String
+        If s Is Nothing Then Return ""
+        Return s
+    End Function
 
 End Class

@@ -188,6 +188,323 @@ Partial Public Class GlobalForm
             AddHandler Me.GroupGrad1.MouseUp, AddressOf GroupeBand_MouseUp
 
         End Sub
+
+        Friend GroupeGradientButton As RegisControlLibrary.GradientButton
+        Friend GroupGrad1 As RegisControlLibrary.TextBand
+        Public mEzRFGrpData As EzRFGrpData
+        Public TitleLabel As System.Windows.Forms.Label
+        Public mCurrentSection As SectionBand
+        Private mDragDepart As Rectangle = Rectangle.Empty
+
+        ''' <summary>
+        ''' Builds the band of group grp in gf.PanelBandeaux: header button, band, title.
+        ''' </summary>
+        Public Sub New(ByVal gf As GlobalForm, ByVal grp As EzRFGrpData, ByVal largeur As Integer, ByVal tabIndex As Integer)
+            mGlobalForm = gf
+            mEzRFGrpData = grp
+            DefautBackgroundColor = gf.PanelBandeaux.BackColor
+            GroupeGradientButton = New RegisControlLibrary.GradientButton
+            GroupGrad1 = New RegisControlLibrary.TextBand
+            TitleLabel = New System.Windows.Forms.Label
+            InitGroupeGradientButton(largeur)
+            InitGroupGrad(largeur, tabIndex)
+            TitleLabel.AutoSize = True
+            TitleLabel.BackColor = System.Drawing.Color.Transparent
+            TitleLabel.Location = New System.Drawing.Point(mGlobalForm.GrpMrgLeft, 28)
+            TitleLabel.Text = grp.Title
+            GroupGrad1.Controls.Add(TitleLabel)
+            GroupGrad1.Height = 64
+            gf.PanelBandeaux.Controls.Add(GroupGrad1)
+            grp.GrpBnd = Me
+            For Each s As EzRFSectData In grp.mSections
+                If s.SectBnd Is Nothing Then s.SectBnd = New SectionBand(s)
+            Next
+            If grp.mSections.Count > 0 Then mCurrentSection = grp.mSections(0).SectBnd
+        End Sub
+
+        Private Sub GroupeGradientButton_ImageClicked(ByVal sender As Object, ByVal e As EventArgs)
+            ' An image click folds or unfolds the band down to its header.
+            GroupGrad1.Height = If(GroupGrad1.Height > GroupeGradientButton.Height, GroupeGradientButton.Height, 64)
+        End Sub
+
+        Private Sub GroupeGradientButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+            Selectionner()
+        End Sub
+
+        Private Sub GroupeGradientButton_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+            Selectionner()
+        End Sub
+
+        Private Sub GroupeGradientButton_MouseEnter(ByVal sender As Object, ByVal e As EventArgs)
+            AfficherImages(True)
+        End Sub
+
+        Private Sub GroupeGradientButton_MouseLeave(ByVal sender As Object, ByVal e As EventArgs)
+            AfficherImages(mGlobalForm.mCurrentGroup Is Me)
+        End Sub
+
+        Private Sub GroupeGradientButton_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+            DébutGlisser(e)
+        End Sub
+
+        Private Sub GroupeGradientButton_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+            mDragDepart = Rectangle.Empty
+        End Sub
+
+        Private Sub GroupeGradientButton_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Glisser(e)
+        End Sub
+
+        Private Sub GroupeGradientButton_GiveFeedback(ByVal sender As Object, ByVal e As GiveFeedbackEventArgs)
+            e.UseDefaultCursors = True
+        End Sub
+
+        Private Sub GroupeGradientButton_DragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
+            GroupeBand_DragEnter(sender, e)
+        End Sub
+
+        Private Sub GroupeGradientButton_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+            GroupeBand_DragDrop(sender, e)
+        End Sub
+
+        Private Sub GroupeBand_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            ' Up and Down make the previous or next group current.
+            Dim n As Integer = mGlobalForm.mEzRFData.mGroupes.IndexOf(mEzRFGrpData)
+            If e.KeyCode = Keys.Up Then n -= 1 Else If e.KeyCode = Keys.Down Then n += 1 Else Exit Sub
+            Dim b As GroupeBand = mGlobalForm.GetGroupBand(n)
+            If b IsNot Nothing Then b.Selectionner()
+            e.Handled = True
+        End Sub
+
+        Private Sub GroupeBand_Click(ByVal sender As Object, ByVal e As EventArgs)
+            Selectionner()
+        End Sub
+
+        Private Sub GroupeBand_DoubleClick(ByVal sender As Object, ByVal e As EventArgs)
+            Selectionner()
+        End Sub
+
+        Private Sub GroupeBand_DragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
+            If e.Data.GetDataPresent(GetType(GroupeBand)) Then e.Effect = DragDropEffects.Move
+        End Sub
+
+        ''' <summary>A band dropped on this one takes its place in the groups and the panel.</summary>
+        Private Sub GroupeBand_DragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+            Dim b As GroupeBand = CType(e.Data.GetData(GetType(GroupeBand)), GroupeBand)
+            If b Is Nothing Or b Is Me Then Exit Sub
+            Dim grps As List(Of EzRFGrpData) = mGlobalForm.mEzRFData.mGroupes
+            Dim n As Integer = grps.IndexOf(mEzRFGrpData)
+            grps.Remove(b.mEzRFGrpData)
+            grps.Insert(n, b.mEzRFGrpData)
+            mGlobalForm.PanelBandeaux.Controls.SetChildIndex(b.GroupGrad1, n)
+        End Sub
+
+        Private Sub GroupeBand_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Selectionner()
+            DébutGlisser(e)
+        End Sub
+
+        Private Sub GroupeBand_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+            Glisser(e)
+        End Sub
+
+        Private Sub GroupeBand_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+            mDragDepart = Rectangle.Empty
+        End Sub
+
+        ''' <summary>Makes this group the current one and gives its band the keyboard.</summary>
+        Friend Sub Selectionner()
+            mGlobalForm.SetCurrentGroup(Me)
+            GroupGrad1.Focus()
+        End Sub
+
+        Friend Sub AfficherImages(ByVal visible As Boolean)
+            For Each d As RegisControlLibrary.ImageDefinition In GroupeGradientButton.mImagesList
+                d.ImageDsp = visible
+            Next
+            GroupeGradientButton.Invalidate()
+        End Sub
+
+        Private Sub DébutGlisser(ByVal e As MouseEventArgs)
+            Dim t As Size = SystemInformation.DragSize
+            mDragDepart = New Rectangle(e.X - t.Width \ 2, e.Y - t.Height \ 2, t.Width, t.Height)
+        End Sub
+
+        Private Sub Glisser(ByVal e As MouseEventArgs)
+            If (e.Button And MouseButtons.Left) = MouseButtons.Left AndAlso mDragDepart <> Rectangle.Empty AndAlso Not mDragDepart.Contains(e.X, e.Y) Then
+                mDragDepart = Rectangle.Empty
+                GroupGrad1.DoDragDrop(Me, DragDropEffects.Move)
+            End If
+        End Sub
     End Class
+
+    ''' <summary>A section of a group, with its current device.</summary>
+    Public Class SectionBand
+        Public mEzRFSectData As EzRFSectData
+        Public mCurrentApp As AppareilBand
+
+        Public Sub New(ByVal s As EzRFSectData)
+            mEzRFSectData = s
+        End Sub
+    End Class
+
+    ''' <summary>A device of a section.</summary>
+    Public Class AppareilBand
+        Public mEzRFAppData As EzRFAppData
+    End Class
+
+    ''' <summary>
+    ''' One entry of the undo history. SectionTerminée and AppareilTerminé hold the value before
+    ''' the action; GrpData holds the group an entry 1001 added.
+    ''' </summary>
+    Public Class UndoData
+        Public Command As Integer
+        Public CurrentDay As Integer
+        Public NeedReevaluation As Boolean
+        Public CurrentGrpNdx As Integer
+        Public CurrentSectNdx As Integer
+        Public ScenePhantom As Boolean
+        Public TimelineCount As Integer
+        Public TimelinePos As Integer
+        Public InsertSection As Boolean
+        Public SectionTerminée As Boolean
+        Public AppareilTerminé As Boolean
+        Public InterférencesType As Integer
+        Public InterfOpenFileAfter As String = ""
+        Public GrpData As EzRFGrpData
+    End Class
+
+    Public mEazyRFDoc As EazyRFDoc
+    Public GrpMrgLeft As Integer = 8
+    Public GrpMrgRight As Integer = 8
+    Public UndoDataList As New List(Of UndoData)
+    ''' <summary>Index of the last applied entry of UndoDataList; -1 when none is.</summary>
+    Public UndoIndexPos As Integer = -1
+    Public MscJourDépart As Integer = 1
+    Public MscNbJours As Integer = 1
+    Public mCurrentGroup As GroupeBand
+    Public mDetailForm As DetailForm
+    Public ScenePhantomGrp As EzRFGrpData
+    Public mInterférencesList As New List(Of InterférenceData)
+    Public InterférencesFrm As InterférencesForm
+    Public Busy As Boolean
+
+    Public Function GetGroupBand(ByVal ndx As Integer) As GroupeBand
+        If ndx < 0 Or ndx >= mEzRFData.mGroupes.Count Then Return Nothing
+        Return mEzRFData.mGroupes(ndx).GrpBnd
+    End Function
+
+    Public Function GetSectionBand(ByVal grpBnd As GroupeBand, ByVal ndx As Integer) As SectionBand
+        If grpBnd Is Nothing OrElse ndx < 0 OrElse ndx >= grpBnd.mEzRFGrpData.mSections.Count Then Return Nothing
+        Return grpBnd.mEzRFGrpData.mSections(ndx).SectBnd
+    End Function
+
+    Public Sub SetCurrentGroup(ByVal b As GroupeBand)
+        If mCurrentGroup IsNot Nothing AndAlso mCurrentGroup IsNot b Then mCurrentGroup.AfficherImages(False)
+        mCurrentGroup = b
+        mDetailForm.mCurrentGroup = b
+        If b IsNot Nothing Then b.AfficherImages(True)
+    End Sub
+
+    Public Sub SetCurrentSection(ByVal s As SectionBand)
+        If mCurrentGroup IsNot Nothing Then mCurrentGroup.mCurrentSection = s
+    End Sub
+
+    ''' <summary>Busy state: wait cursor, and the document's commands locked.</summary>
+    Public Sub SetBusy(ByVal b As Boolean)
+        Busy = b
+        Cursor.Current = If(b, Cursors.WaitCursor, Cursors.Default)
+        Me.UseWaitCursor = b
+    End Sub
+
+    ''' <summary>Command "add a group": a group with one permanent section, made current (entry 1001).</summary>
+    Public Sub AjouterGroupe()
+        Dim grp As New EzRFGrpData
+        grp.Title = Langues.Courante.Texte(2134, "") & (mEzRFData.mGroupes.Count + 1).ToString
+        grp.NbSectPerm = 1
+        grp.mSections.Add(New EzRFSectData)
+        Dim u As New UndoData
+        u.Command = 1001
+        u.CurrentDay = MscJourDépart
+        u.CurrentGrpNdx = mEzRFData.mGroupes.Count
+        u.GrpData = grp
+        AjouterUndo(u)
+        InsérerGroupe(grp, u.CurrentGrpNdx)
+    End Sub
+
+    ''' <summary>Records a new action; the entries after UndoIndexPos (the redo tail) are dropped.</summary>
+    Public Sub AjouterUndo(ByVal u As UndoData)
+        UndoDataList.RemoveRange(UndoIndexPos + 1, UndoDataList.Count - UndoIndexPos - 1)
+        UndoDataList.Add(u)
+        UndoIndexPos = UndoDataList.Count - 1
+        MajMenusUndo()
+    End Sub
+
+    Private Sub InsérerGroupe(ByVal grp As EzRFGrpData, ByVal ndx As Integer)
+        mEzRFData.mGroupes.Insert(ndx, grp)
+        Dim b As New GroupeBand(Me, grp, PanelBandeaux.ClientSize.Width - 25, ndx)
+        PanelBandeaux.Controls.SetChildIndex(b.GroupGrad1, ndx)
+        SetCurrentGroup(b)
+    End Sub
+
+    Private Sub RetirerGroupe(ByVal ndx As Integer)
+        Dim grp As EzRFGrpData = mEzRFData.mGroupes(ndx)
+        mEzRFData.mGroupes.RemoveAt(ndx)
+        PanelBandeaux.Controls.Remove(grp.GrpBnd.GroupGrad1)
+        grp.GrpBnd.GroupGrad1.Dispose()
+        grp.GrpBnd = Nothing
+        If mCurrentGroup Is Nothing OrElse mCurrentGroup.mEzRFGrpData Is grp Then
+            SetCurrentGroup(GetGroupBand(mEzRFData.mGroupes.Count - 1))
+        End If
+    End Sub
+
+    ''' <summary>Reverses the entry UndoIndexPos.</summary>
+    Public Sub UndoMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If UndoIndexPos < 0 Then Exit Sub
+        Dim u As UndoData = UndoDataList(UndoIndexPos)
+        Select Case u.Command
+            Case 1001
+                RetirerGroupe(u.CurrentGrpNdx)
+            Case 2073
+                Dim s As SectionBand = SelectionnerCible(u)
+                If s IsNot Nothing Then s.mEzRFSectData.SectTerminé = u.SectionTerminée
+        End Select
+        UndoIndexPos -= 1
+        MajMenusUndo()
+    End Sub
+
+    ''' <summary>Re-applies the entry UndoIndexPos + 1 and makes its group and section current.</summary>
+    Public Sub RedoMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Dim k As Integer = UndoIndexPos + 1
+        If k >= UndoDataList.Count Then Exit Sub
+        Dim u As UndoData = UndoDataList(k)
+        If u.Command = 1001 Then InsérerGroupe(u.GrpData, u.CurrentGrpNdx)
+        Dim s As SectionBand = SelectionnerCible(u)
+        If u.Command = 2073 And s IsNot Nothing Then s.mEzRFSectData.SectTerminé = Not u.SectionTerminée
+        UndoIndexPos = k
+        MajMenusUndo()
+    End Sub
+
+    ''' <summary>Makes the group and section of entry u current; returns that section.</summary>
+    Private Function SelectionnerCible(ByVal u As UndoData) As SectionBand
+        Dim b As GroupeBand = GetGroupBand(u.CurrentGrpNdx)
+        If b Is Nothing Then Return Nothing
+        SetCurrentGroup(b)
+        Dim s As SectionBand = GetSectionBand(b, u.CurrentSectNdx)
+        If s IsNot Nothing Then b.mCurrentSection = s
+        Return s
+    End Function
+
+    ''' <summary>The document's Undo and Redo items follow UndoIndexPos.</summary>
+    Public Sub MajMenusUndo()
+        If mEazyRFDoc Is Nothing Then Exit Sub
+        Dim k As Integer = UndoIndexPos + 1
+        mEazyRFDoc.UndoMenuItem.Enabled = UndoIndexPos >= 0
+        mEazyRFDoc.UndoMenuItem.Text = EazyRFDoc.UndoTexte
+        If UndoIndexPos >= 0 Then mEazyRFDoc.UndoMenuItem.Text &= " " & Langues.Courante.Texte(UndoDataList(UndoIndexPos).Command, "")
+        mEazyRFDoc.RedoMenuItem.Enabled = k < UndoDataList.Count
+        mEazyRFDoc.RedoMenuItem.Text = EazyRFDoc.RedoTexte
+        If k < UndoDataList.Count Then mEazyRFDoc.RedoMenuItem.Text &= " " & Langues.Courante.Texte(UndoDataList(k).Command, "")
+    End Sub
 
 End Class

@@ -68,7 +68,7 @@ Partial Public Class GlobalForm
 
     ' OnSavePDF_Execute: génération du fichier PDF correspondant au rapport
     Public Sub OnSavePDF_Execute(ByVal Filename As String)
-        Dim RapportTitleMagnifiyFont As System.Drawing.Font
+        Dim RapportTitleMagnifiyFont As XFont
         ' compteurs de boucle
         Dim RptGrpLoopIndex As Integer
         Dim RptSectLoopIndex As Integer
@@ -98,11 +98,12 @@ Partial Public Class GlobalForm
         PrntNoApp = 0
         PrntNoFréq = 0
         PrntNoCh = 0
+        Dim Page As PageRapport = PageRapport.De(PrintDocument1)
 
-        MargeGauche = PrintDocument1.DefaultPageSettings.Margins.Left
-        MargeDroite = PrintDocument1.DefaultPageSettings.Margins.Right
-        MargeHaut = PrintDocument1.DefaultPageSettings.Margins.Top
-        MargeBas = PrintDocument1.DefaultPageSettings.Margins.Bottom
+        MargeGauche = Page.Margins.Left
+        MargeDroite = Page.Margins.Right
+        MargeHaut = Page.Margins.Top
+        MargeBas = Page.Margins.Bottom
         ' Printer margins and paper sizes are in hundredths of an inch, and PDF points are 1/72
         ' inch, so multiplying by 0.72 converts them (100 hundredths = 72 points).
         PrntPageGaucheX = MargeGauche * PrntNextLineFactor
@@ -112,18 +113,18 @@ Partial Public Class GlobalForm
         ' PaperSize is always given in portrait orientation, so landscape swaps width and height
         ' here. Landscape pages are shorter, which is why they allow fewer frequencies (28 rather
         ' than 40).
-        If PrintDocument1.DefaultPageSettings.Landscape Then
-            LargeurUtile = PrintDocument1.DefaultPageSettings.PaperSize.Height - MargesHauteur
-            HauteurUtile = PrintDocument1.DefaultPageSettings.PaperSize.Width - MargesLargeur
-            LargeurPage = CInt(PrintDocument1.DefaultPageSettings.PaperSize.Height * PrntNextLineFactor)
-            HauteurPage = CInt(PrintDocument1.DefaultPageSettings.PaperSize.Width * PrntNextLineFactor)
+        If Page.Landscape Then
+            LargeurUtile = Page.PaperSize.Height - MargesHauteur
+            HauteurUtile = Page.PaperSize.Width - MargesLargeur
+            LargeurPage = CInt(Page.PaperSize.Height * PrntNextLineFactor)
+            HauteurPage = CInt(Page.PaperSize.Width * PrntNextLineFactor)
             RapportMaxNbFréq = 28
         Else
-            LargeurUtile = PrintDocument1.DefaultPageSettings.PaperSize.Width - MargesLargeur
-            HauteurUtile = PrintDocument1.DefaultPageSettings.PaperSize.Height - MargesHauteur
+            LargeurUtile = Page.PaperSize.Width - MargesLargeur
+            HauteurUtile = Page.PaperSize.Height - MargesHauteur
             ' A4 portrait is 827 x 1169 hundredths, which rounds to a 595 x 842 point page.
-            LargeurPage = CInt(PrintDocument1.DefaultPageSettings.PaperSize.Width * PrntNextLineFactor)
-            HauteurPage = CInt(PrintDocument1.DefaultPageSettings.PaperSize.Height * PrntNextLineFactor)
+            LargeurPage = CInt(Page.PaperSize.Width * PrntNextLineFactor)
+            HauteurPage = CInt(Page.PaperSize.Height * PrntNextLineFactor)
             RapportMaxNbFréq = 40
         End If
 
@@ -188,7 +189,7 @@ Partial Public Class GlobalForm
         Next
 
         PdfChart = New PdfDocument
-        PdfChart.DocumentInfo.CreationDate = Date.Now()
+        PdfChart.Info.CreationDate = Date.Now()
         ' These permissions leave printing allowed and turn off editing, extraction, annotations
         ' and form filling.
         PdfChart.SecuritySettings.PermitPrint = True
@@ -207,7 +208,7 @@ Partial Public Class GlobalForm
         PrntDessinePremierePage(Gfx)
         PrntFormat = New XStringFormat()
         szText = ""
-        RapportTitleMagnifiyFont = New System.Drawing.Font("", 8.5F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.World)
+        RapportTitleMagnifiyFont = New XFont("", 8.5, XFontStyle.Regular)
         PrntFormat.LineAlignment = XLineAlignment.Near
         PrntDessineEnTete(Gfx)
         If My.Forms.RapportForm.mDetailFrm.ChkImprimerDetail.Checked Then
@@ -225,7 +226,7 @@ Partial Public Class GlobalForm
                 ' graphics of the new page.
                 szText = "" & PrntNoPage & Langues.Courante.Texte(1171, "") & PrntNbTotalPages
                 TitreSize = Gfx.MeasureString(szText, RapportTitleMagnifiyFont)
-                Gfx.DrawString(szText, RapportTitleMagnifiyFont, Brushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
+                Gfx.DrawString(szText, RapportTitleMagnifiyFont, XBrushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
                 PdfPage = PdfChart.AddPage()
                 PdfPage.Height = HauteurPage
                 PdfPage.Width = LargeurPage
@@ -251,7 +252,7 @@ Partial Public Class GlobalForm
                     If PrntPagePleine Then
                         szText = "" & PrntNoPage & Langues.Courante.Texte(1171, "") & PrntNbTotalPages
                         TitreSize = Gfx.MeasureString(szText, RapportTitleMagnifiyFont)
-                        Gfx.DrawString(szText, RapportTitleMagnifiyFont, Brushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
+                        Gfx.DrawString(szText, RapportTitleMagnifiyFont, XBrushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
                         PdfPage = PdfChart.AddPage()
                         PdfPage.Height = HauteurPage
                         PdfPage.Width = LargeurPage
@@ -272,7 +273,7 @@ Partial Public Class GlobalForm
         ' The last page always gets its footer, even when it holds only a header.
         szText = "" & PrntNoPage & Langues.Courante.Texte(1171, "") & PrntNbTotalPages
         TitreSize = Gfx.MeasureString(szText, RapportTitleMagnifiyFont)
-        Gfx.DrawString(szText, RapportTitleMagnifiyFont, Brushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
+        Gfx.DrawString(szText, RapportTitleMagnifiyFont, XBrushes.Black, PrntPageGaucheX + (PrntPageLargeur - TitreSize.Width) / 2, PrntPageBasY - 2, PrntFormat)
 
         PdfChart.Save(Filename)
 
@@ -290,5 +291,45 @@ Partial Public Class GlobalForm
 
     End Sub
 
+    ''' <summary>
+    ''' Page of the report: the printer's default page where a printer is installed, else A4
+    ''' portrait with margins of one inch (sizes in hundredths of an inch).
+    ''' </summary>
+    Private Class PageRapport
+        Public Margins As New Margins(100, 100, 100, 100)
+        Public PaperSize As New PaperSize("A4", 827, 1169)
+        Public Landscape As Boolean
+
+        Public Shared Function De(ByVal doc As PrintDocument) As PageRapport
+            Dim p As New PageRapport
+            If PrinterSettings.InstalledPrinters.Count > 0 Then
+                p.Margins = doc.DefaultPageSettings.Margins
+                p.PaperSize = doc.DefaultPageSettings.PaperSize
+                p.Landscape = doc.DefaultPageSettings.Landscape
+            End If
+            Return p
+        End Function
+    End Class
+
+    Private Sub PrntDessinePremierePage(ByVal Gfx As XGraphics)
+        PrntNbTotalPages = 1
+    End Sub
+
+    Private Sub PrntDessineEnTete(ByVal Gfx As XGraphics)
+    End Sub
+
+    Private Sub PrntDessineEnTeteReduit(ByVal Gfx As XGraphics)
+    End Sub
+
+    Private Sub PrntDessineDetail(ByVal Gfx As XGraphics)
+    End Sub
+
+    Private Sub PrntDessineGroupe(ByVal Gfx As XGraphics)
+        PrntNoGrp += 1
+    End Sub
+
+    Private Sub PrntDessineCanal(ByVal Gfx As XGraphics)
+        PrntNoCh += 1
+    End Sub
 
 End Class

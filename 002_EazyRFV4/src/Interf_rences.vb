@@ -34,3 +34,55 @@ Partial Public Class InterférencesForm
     Public InterfDgvScrollTimer As System.Windows.Forms.Timer
 
 End Class
+
+Partial Public Class InterférencesForm
+
+    Private Sub Héberger(ByVal f As InterfSousForm, ByVal p As TabPage)
+        p.Controls.Add(f)
+        f.Show()
+    End Sub
+
+    ''' <summary>
+    ''' Opens an interference file (one interference a line) and shows it: in file order, sorted,
+    ''' and its name in the info zone. The lists' selections are left as they are.
+    ''' </summary>
+    Public Sub LoadFile(ByVal fichier As String)
+        Dim lignes As String() = If(IO.File.Exists(fichier), IO.File.ReadAllLines(fichier), New String() {})
+        OpenFileNameShort = IO.Path.GetFileName(fichier)
+        Me.Text = OpenFileNameShort
+        mIMAppNormalFrm.Liste.Items.Clear()
+        mIMAppNormalFrm.Liste.Items.AddRange(lignes)
+        Array.Sort(lignes)
+        mIMAppSortFrm.Liste.Items.Clear()
+        mIMAppSortFrm.Liste.Items.AddRange(lignes)
+        InfoZoneTexte = New DalraTec.ZoneTexte
+        InfoZoneTexte.AddLigneText(OpenFileNameShort)
+        InfoPanel.Invalidate()
+    End Sub
+
+    Private Sub InfoPanel_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles InfoPanel.Paint
+        InfoZoneTexte.DrawZoneTexte(e.Graphics, InfoPanel.ClientRectangle)
+    End Sub
+
+    ''' <summary>Shows the devices of the current group and of its current section.</summary>
+    Private Sub InterférencesForm_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
+        mIMGrpAppFrm.Liste.Items.Clear()
+        mIMAppVarFrm.Liste.Items.Clear()
+        If mGlobalForm Is Nothing OrElse mGlobalForm.mCurrentGroup Is Nothing Then Exit Sub
+        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
+            For Each a As EzRFAppData In s.mAppareils
+                mIMGrpAppFrm.Liste.Items.Add(a.Title)
+                If mGlobalForm.mCurrentGroup.mCurrentSection IsNot Nothing AndAlso s Is mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData Then mIMAppVarFrm.Liste.Items.Add(a.Title)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Closing hides the window; the global view keeps it.</summary>
+    Private Sub InterférencesForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
+    End Sub
+
+End Class

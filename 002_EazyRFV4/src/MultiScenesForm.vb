@@ -19,7 +19,7 @@ Partial Public Class MultiScenesForm
     ''' Redoes the next undo entry, then brings this form's buttons, day, group, sections, timeline,
     ''' finished flags and interference lists in line with the redone state.
     ''' </summary>
-    Private Sub RedoButton_Click(sender As Object, e As EventArgs)
+    Private Sub RedoButton_Click(sender As Object, e As EventArgs) Handles RedoButton.Click
         Dim bCmdApp As Boolean = False
         Dim bCmdSect As Boolean = False
         Dim bCmdPerm As Boolean = False
@@ -125,7 +125,7 @@ Partial Public Class MultiScenesForm
         End If
 
         If bCmdGroupe Then
-            mGlobalForm.mCurrentGroup.mEzRFGrpData.Title = Traduction.GetTexte(2134, "") & mGlobalForm.mEzRFData.mGroupes.Count.ToString
+            mGlobalForm.mCurrentGroup.mEzRFGrpData.Title = Langues.Courante.Texte(2134, "") & mGlobalForm.mEzRFData.mGroupes.Count.ToString
             mGlobalForm.mCurrentGroup.TitleLabel.Text = mGlobalForm.mCurrentGroup.mEzRFGrpData.Title
             mGlobalForm.mDetailForm.mCurrentGroup.TitleLabel.Text = mGlobalForm.mCurrentGroup.mEzRFGrpData.Title
             mGlobalForm.mCurrentGroup.mEzRFGrpData.NbSectPerm = 1
@@ -182,7 +182,7 @@ Partial Public Class MultiScenesForm
             If interfType = 0 Then
                 ' The page is switched only when the current page has a non-blank name.
                 If InterfTabControl.mSelectedPage.Name.Trim <> "" Then
-                    InterfTabControl.TabPages(0).Select()
+                    InterfTabControl.SelectedIndex = 0
                 End If
                 InterfFileLabel.Text = interfFile
                 mScenesInterfFileFrm.RefreshList()
@@ -204,7 +204,7 @@ Partial Public Class MultiScenesForm
                 mScenesInterfFileFrm.SelectRow(selRow)
             ElseIf interfType = 1 Then
                 If InterfTabControl.mSelectedPage.Name.Trim <> "" Then
-                    InterfTabControl.TabPages(1).Select()
+                    InterfTabControl.SelectedIndex = 1
                 End If
                 InterfFileLabel.Text = interfFile
                 mScenesInterfSceneFrm.RefreshList()
@@ -233,8 +233,8 @@ Partial Public Class MultiScenesForm
             DelayStartSub.Start(AddressOf AjusterDetailLabelScrollbars, 30)
         End If
 
-        ' With a pending re-evaluation the method exits here, so RefreshDisplay and SetBusy(False)
-        ' below are skipped and the busy state set earlier stays on.
+        ' With a pending re-evaluation the method exits here; DelayedReevaluation then refreshes
+        ' the display and clears the busy state set earlier.
         If needReevaluation Then
             DelayStartSub.Start(AddressOf DelayedReevaluation, 50)
             Exit Sub
@@ -242,6 +242,248 @@ Partial Public Class MultiScenesForm
 
         RefreshDisplay(True)
         mGlobalForm.SetBusy(False)
+    End Sub
+
+    Public RedoInfoText As String = ""
+    ''' <summary>Interferences found between the current group's devices (same frequency).</summary>
+    Public mAutoInterférences As New List(Of InterférenceData)
+    ''' <summary>Frequencies of the current group's devices.</summary>
+    Public mFréquences As New List(Of Double)
+    Public AppMultiple As Boolean
+    ''' <summary>Sections of the current group active on SelectJour.</summary>
+    Public SectionsAccessibles As New List(Of EzRFSectData)
+    Private mMaj As Boolean
+
+    Public Sub New()
+        InitializeComponent()
+        mScenesInterfFileFrm = New MultiScInterfFile
+        mScenesInterfSceneFrm = New MultiScInterfScène
+        mScenesInterfAutoFrm = New MultiScInterfAuto
+        Héberger(mScenesInterfFileFrm, InterfFileTabPage)
+        Héberger(mScenesInterfSceneFrm, InterfSceneTabPage)
+        Héberger(mScenesInterfAutoFrm, InterfAutoTabPage)
+    End Sub
+
+    Private Sub Héberger(ByVal f As MultiScInterfGrille, ByVal p As TabPage)
+        f.mMultiScenesForm = Me
+        f.Dock = DockStyle.Fill
+        p.Controls.Add(f)
+        f.Show()
+    End Sub
+
+    Private Sub MultiScenesForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        SelectJour = mGlobalForm.MscJourDépart
+        mSelectGrp = mGlobalForm.mCurrentGroup
+        SetAllSectionsAccessibilityForCurrentDay()
+        MajDepuisDocument()
+    End Sub
+
+    ''' <summary>Brings the buttons and lists in line with the document (after its own Undo/Redo/commands).</summary>
+    Public Sub MajDepuisDocument()
+        mSelectGrp = mGlobalForm.mCurrentGroup
+        UndoButton.Enabled = mEazyRFDoc.UndoMenuItem.Enabled
+        UndoButton.ToolTipText = mEazyRFDoc.UndoMenuItem.Text
+        RedoButton.Enabled = mEazyRFDoc.RedoMenuItem.Enabled
+        RedoButton.ToolTipText = mEazyRFDoc.RedoMenuItem.Text
+        SetAllSectionsAccessibilityForCurrentDay()
+        LireFréquences()
+        GenerateDocAutoInterférences()
+        mScenesInterfFileFrm.RefreshList()
+        mScenesInterfSceneFrm.RefreshList()
+        mScenesInterfAutoFrm.RefreshList()
+        RefreshDisplay(True)
+    End Sub
+
+    ''' <summary>Undoes the last entry and brings the view in line.</summary>
+    Private Sub UndoButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UndoButton.Click
+        mGlobalForm.SetBusy(True)
+        mGlobalForm.UndoMenuItem_Click(sender, e)
+        UndoIntrIndex -= 1
+        MajDepuisDocument()
+        mGlobalForm.SetBusy(False)
+    End Sub
+
+    ''' <summary>The user ticks or unticks "section finished": recorded as entry 2073.</summary>
+    Private Sub SectTerminéCheckBox_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SectTerminéCheckBox.Click
+        Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
+        If g Is Nothing OrElse g.mCurrentSection Is Nothing Then Exit Sub
+        Dim s As EzRFSectData = g.mCurrentSection.mEzRFSectData
+        Dim u As New GlobalForm.UndoData
+        u.Command = 2073
+        u.CurrentDay = SelectJour
+        u.CurrentGrpNdx = mEzRFData.mGroupes.IndexOf(g.mEzRFGrpData)
+        u.CurrentSectNdx = g.mEzRFGrpData.mSections.IndexOf(s)
+        u.SectionTerminée = s.SectTerminé
+        s.SectTerminé = SectTerminéCheckBox.Checked
+        mGlobalForm.AjouterUndo(u)
+        UndoIntrIndex += 1
+        MajDepuisDocument()
+    End Sub
+
+    Private Sub GroupesListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles GroupesListBox.SelectedIndexChanged
+        If mMaj Or GroupesListBox.SelectedIndex < 0 Then Exit Sub
+        mGlobalForm.SetCurrentGroup(mGlobalForm.GetGroupBand(GroupesListBox.SelectedIndex))
+        MajDepuisDocument()
+    End Sub
+
+    Private Sub SectionsListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles SectionsListBox.SelectedIndexChanged
+        If mMaj Or SectionsListBox.SelectedIndex < 0 Then Exit Sub
+        mGlobalForm.SetCurrentSection(SectionsAccessibles(SectionsListBox.SelectedIndex).SectBnd)
+        DisplayGrpSectInfos()
+        RemplirAppareils()
+    End Sub
+
+    Private Sub AppsListBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles AppsListBox.SelectedIndexChanged
+        VérifierSiSélectionAppMultiple()
+    End Sub
+
+    Private Sub VérifierSiSélectionAppMultiple()
+        AppMultiple = AppsListBox.SelectedIndices.Count > 1
+    End Sub
+
+    Private Sub SetAllSectionsAccessibilityForCurrentDay()
+        SectionsAccessibles.Clear()
+        If mGlobalForm.mCurrentGroup Is Nothing Then Exit Sub
+        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
+            If s.Jour = 0 Or s.Jour = SelectJour Then SectionsAccessibles.Add(s)
+        Next
+    End Sub
+
+    ''' <summary>Shifts by delta the timeline positions from fromEvent on, in every section of the current group.</summary>
+    Private Sub MoveSectionsEvent(ByVal fromEvent As Integer, ByVal delta As Integer)
+        MoveSectionsEventExceptSect(fromEvent, delta, Nothing)
+    End Sub
+
+    Private Sub MoveSectionsEventExceptSect(ByVal fromEvent As Integer, ByVal delta As Integer, ByVal sauf As EzRFSectData)
+        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
+            If s IsNot sauf Then
+                For i As Integer = 0 To s.TimelinePos.Count - 1
+                    If s.TimelinePos(i) >= fromEvent Then s.TimelinePos(i) += delta
+                Next
+            End If
+        Next
+    End Sub
+
+    Private Sub UpdateGroupTitle()
+        GroupTitleLabel.Text = If(mSelectGrp Is Nothing, "", mSelectGrp.mEzRFGrpData.Title)
+    End Sub
+
+    Private Sub SetNbSectionsInGrp(ByVal grp As EzRFGrpData)
+        SectionsListBox.Height = SectionsListBox.ItemHeight * Math.Max(1, grp.mSections.Count) + 4
+        SectTerminéCheckBox.Top = SectionsListBox.Bottom + 6
+        AppsListBox.Top = SectTerminéCheckBox.Bottom + 6
+    End Sub
+
+    ''' <summary>The device list is as high as the devices of the group's permanent sections.</summary>
+    Private Sub SetPermanentAppsHeight(ByVal grp As EzRFGrpData)
+        Dim n As Integer = 0
+        For i As Integer = 0 To Math.Min(grp.NbSectPerm, grp.mSections.Count) - 1
+            n += grp.mSections(i).mAppareils.Count
+        Next
+        AppsListBox.Height = AppsListBox.ItemHeight * Math.Max(1, n) + 4
+    End Sub
+
+    Private Sub LireFréquences()
+        mFréquences.Clear()
+        If mGlobalForm.mCurrentGroup Is Nothing Then Exit Sub
+        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
+            For Each a As EzRFAppData In s.mAppareils
+                mFréquences.Add(a.Fréquence)
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Two devices of the current group on the same frequency interfere.</summary>
+    Private Sub GenerateDocAutoInterférences()
+        mAutoInterférences.Clear()
+        If mGlobalForm.mCurrentGroup Is Nothing Then Exit Sub
+        Dim apps As New List(Of EzRFAppData)
+        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
+            apps.AddRange(s.mAppareils)
+        Next
+        For i As Integer = 0 To apps.Count - 1
+            For j As Integer = i + 1 To apps.Count - 1
+                If apps(i).Fréquence = apps(j).Fréquence Then
+                    mAutoInterférences.Add(New InterférenceData With {.Title = apps(i).Title & " / " & apps(j).Title})
+                End If
+            Next
+        Next
+    End Sub
+
+    Private Sub DelayedUpdateSections()
+        mMaj = True
+        SectionsListBox.Items.Clear()
+        For Each s As EzRFSectData In SectionsAccessibles
+            SectionsListBox.Items.Add((s.mAppareils.Count).ToString & " - " & s.Title)
+        Next
+        Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
+        If g IsNot Nothing AndAlso g.mCurrentSection IsNot Nothing Then
+            SectionsListBox.SelectedIndex = SectionsAccessibles.IndexOf(g.mCurrentSection.mEzRFSectData)
+        End If
+        mMaj = False
+        RemplirAppareils()
+    End Sub
+
+    Private Sub RemplirAppareils()
+        AppsListBox.Items.Clear()
+        Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
+        If g Is Nothing OrElse g.mCurrentSection Is Nothing Then Exit Sub
+        For Each a As EzRFAppData In g.mCurrentSection.mEzRFSectData.mAppareils
+            AppsListBox.Items.Add(a.Title)
+        Next
+        SelectUndoCurrentApp()
+    End Sub
+
+    Private Sub AjusterDetailLabelScrollbars()
+        DetailPanel.AutoScrollMinSize = New Size(0, AppsListBox.Bottom + 8)
+    End Sub
+
+    Private Sub DelayedUpdateGroups()
+        mMaj = True
+        GroupesListBox.Items.Clear()
+        For Each g As EzRFGrpData In mEzRFData.mGroupes
+            GroupesListBox.Items.Add(g.Title)
+        Next
+        If mGlobalForm.mCurrentGroup IsNot Nothing Then
+            GroupesListBox.SelectedIndex = mEzRFData.mGroupes.IndexOf(mGlobalForm.mCurrentGroup.mEzRFGrpData)
+        End If
+        mMaj = False
+    End Sub
+
+    ''' <summary>Ends a redo that needed the frequencies re-evaluated, and leaves the busy state.</summary>
+    Private Sub DelayedReevaluation()
+        LireFréquences()
+        GenerateDocAutoInterférences()
+        mScenesInterfAutoFrm.RefreshList()
+        RefreshDisplay(True)
+        mGlobalForm.SetBusy(False)
+    End Sub
+
+    Private Sub SelectUndoCurrentApp()
+        Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
+        If g Is Nothing OrElse g.mCurrentSection Is Nothing OrElse g.mCurrentSection.mCurrentApp Is Nothing Then Exit Sub
+        Dim n As Integer = g.mCurrentSection.mEzRFSectData.mAppareils.IndexOf(g.mCurrentSection.mCurrentApp.mEzRFAppData)
+        AppsListBox.ClearSelected()
+        If n >= 0 And n < AppsListBox.Items.Count Then AppsListBox.SelectedIndex = n
+    End Sub
+
+    Private Sub DisplayGrpSectInfos()
+        Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
+        UpdateGroupTitle()
+        SectTerminéCheckBox.Enabled = g IsNot Nothing AndAlso g.mCurrentSection IsNot Nothing
+        SectTerminéCheckBox.Checked = SectTerminéCheckBox.Enabled AndAlso g.mCurrentSection.mEzRFSectData.SectTerminé
+    End Sub
+
+    Private Sub RefreshDisplay(ByVal b As Boolean)
+        If mGlobalForm.mCurrentGroup IsNot Nothing Then
+            SetNbSectionsInGrp(mGlobalForm.mCurrentGroup.mEzRFGrpData)
+            SetPermanentAppsHeight(mGlobalForm.mCurrentGroup.mEzRFGrpData)
+        End If
+        DelayedUpdateGroups()
+        DelayedUpdateSections()
+        DisplayGrpSectInfos()
+        AjusterDetailLabelScrollbars()
+        If b Then Me.Refresh()
     End Sub
 
 End Class

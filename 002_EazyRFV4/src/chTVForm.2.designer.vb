@@ -19,9 +19,9 @@ Partial Class ChTVForm
   Friend WithEvents CH35GrdBtnPalI As RegisControlLibrary.GradientButton
   Friend WithEvents CH33GrdBtnPalI As RegisControlLibrary.GradientButton
   Friend WithEvents CH34GrdBtnPalI As RegisControlLibrary.GradientButton
-  Friend WithEvents SECAMLCHGroupBox As MyControls.MyGroupBox
-  Friend WithEvents DuplexGapSECAMLCheckBox As System.Windows.Forms.CheckBox
-  Friend WithEvents BloquerCanauxSECAMLCheckBox As System.Windows.Forms.CheckBox
+  Friend WithEvents GroupBox_SECAML As MyControls.MyGroupBox
+  Friend WithEvents Chk_DuplexGapSECAML As System.Windows.Forms.CheckBox
+  Friend WithEvents Chk_BloquerCanauxSECAML As System.Windows.Forms.CheckBox
   Friend WithEvents CliquezANLabelSECAML As System.Windows.Forms.Label
   Friend WithEvents CH69GrdBtnSecamL As RegisControlLibrary.GradientButton
   Friend WithEvents CH68GrdBtnSecamL As RegisControlLibrary.GradientButton
@@ -90,12 +90,12 @@ Partial Class ChTVForm
   Friend WithEvents CH35GrdBtnSecamL As RegisControlLibrary.GradientButton
   Friend WithEvents CH33GrdBtnSecamL As RegisControlLibrary.GradientButton
   Friend WithEvents CH34GrdBtnSecamL As RegisControlLibrary.GradientButton
-  Friend WithEvents DuplexGapSECAML700CheckBox As System.Windows.Forms.CheckBox
-  Friend WithEvents BloquerCanauxSECAML700CheckBox As System.Windows.Forms.CheckBox
-  Friend WithEvents StandardTextBand As RegisControlLibrary.TextBand
-  Friend WithEvents PALIBtn As RegisControlLibrary.TextButton
-  Friend WithEvents SECAMBtn As RegisControlLibrary.TextButton
-  Friend WithEvents PALBGBtn As RegisControlLibrary.TextButton
-  Friend WithEvents NTSCBtn As RegisControlLibrary.TextButton
-  Friend WithEvents OnNameCH As System.Windows.Forms.Button
+  Friend WithEvents Chk_DuplexGapSECAML700 As System.Windows.Forms.CheckBox
+  Friend WithEvents Chk_BloquerCanauxSECAML700 As System.Windows.Forms.CheckBox
+  Friend WithEvents StandardVideoLbl As RegisControlLibrary.TextBand
+  Friend WithEvents Btn_PALI As RegisControlLibrary.TextButton
+  Friend WithEvents Btn_SECAML As RegisControlLibrary.TextButton
+  Friend WithEvents Btn_PALBG As RegisControlLibrary.TextButton
+  Friend WithEvents Btn_NTSC As RegisControlLibrary.TextButton
+  Friend WithEvents Btn_CanauxLocaux3 As System.Windows.Forms.Button
 End Class

@@ -89,6 +89,46 @@ namespace CBIOS4NET
 			CBIOSException.Verify(NativeMethods.CBIOS_OpenByIndex(Index, wAppID));
 		}
 
+		/// <summary>
+		///   Handle for the box at a 1-based scan index (internal use only).
+		/// </summary>
+		internal BoxHandle(int index)
+		{
+			_index = index;
+		}
+
+		/// <summary>
+		/// A handle has no open session, so its information is read by opening the box read-only
+		/// on a thread of its own, which is ended afterwards.
+		/// </summary>
+		internal override void GetInfo()
+		{
+			ThreadContext tc = new ThreadContext();
+			try
+			{
+				OpenCore(tc, 0);
+				tc.Invoke(new __tc_GetInfo_deleg(ReadInfoAndClose), new object[0]);
+			}
+			finally
+			{
+				tc.Dispose();
+			}
+		}
+
+		private void ReadInfoAndClose()
+		{
+			try
+			{
+				ReadInfo();
+			}
+			finally
+			{
+				NativeMethods.CBIOS_Close();
+				NativeMethods.CBIOS_Disconnect();
+				NativeMethods.CBIOS_Finish();
+			}
+		}
+
 		private delegate AppInfo[] __tc_GetApplications_deleg();
 		private delegate void __tc_GetInfo_deleg();
 		private delegate byte[] __tc_GetSerialNum_deleg();

@@ -247,6 +247,47 @@ namespace CBIOS4NET
 		/// </summary>
 		protected bool _gotInfo;
 		protected byte[] _serialNum;
+
+		/// <summary>
+		/// Fills the cached fields from the box. An opened box is asked on its own thread; a box
+		/// without a thread context is asked on the calling thread.
+		/// </summary>
+		internal virtual void GetInfo()
+		{
+			ThreadContext tc = _tc;
+			if (tc != null && tc.InvokeRequired)
+			{
+				tc.Invoke(new __tc_GetInfo_deleg(GetInfo), new object[0]);
+				return;
+			}
+			ReadInfo();
+		}
+
+		/// <summary>
+		/// Reads the information of the box open in the calling thread's session.
+		/// </summary>
+		internal void ReadInfo()
+		{
+			CBIOS_BOX_INFO info;
+			CBIOSException.Verify(NativeMethods.CBIOS_GetBoxInfo(&info));
+			_type = (BoxTypeInfo)info.Type;
+			_wCBIOS = (ushort)info.CBIOSVersion;
+			_dwDeveloperID = info.DeveloperID;
+			_boxVersion = new BoxVersion(info.FirmwareHi, info.FirmwareLo);
+			_dwBoxName = info.BoxName;
+			_bLogin = (BoxLoginInfo)info.Login;
+			_dwModel = (BoxModelInfo)info.Model;
+			_bMPI = info.MPI != 0;
+			_appPolicy = info.AppPolicy != 0;
+			_memSize = new BoxRAMSize(info.RAMSize[0], info.RAMSize[1], info.RAMSize[2], info.RAMSize[3], info.RAMSize[4], info.RAMSize[5]);
+			_label = new byte[Math.Min(Math.Max(info.LabelLength, 0), CryptoboxManager.MaxLabelLength)];
+			for (int i = 0; i < _label.Length; i++)
+			{
+				_label[i] = info.Label[i];
+			}
+			_gotInfo = true;
+		}
+
 		private delegate void __tc_GetInfo_deleg();
 		private delegate byte[] __tc_GetSerialNum_deleg();
 

@@ -14,7 +14,7 @@ using RFP;
     /// means that the modification could be made only with appropriate (Admin) password.
     /// </summary>
 
-    public class DataObject
+    public partial class DataObject
     {
         //-----------------------------------------------------------------------------
         // Internal variables.
@@ -24,7 +24,7 @@ using RFP;
         /// fDO is the native object pointer and fParentBox the box it came from; the two are kept
         /// as a pair.
         /// </summary>
-        internal Box	fParentBox;
+        internal Cryptobox	fParentBox;
     } // class DataObject
 
 	/// <summary>
@@ -32,12 +32,24 @@ using RFP;
 	/// </summary>
 	public class DataObjectDWORD : DataObject
     {
+        /// <summary>
+        /// Creates the data object with the given handle in the given RAM at the given offset.
+        /// </summary>
+        public DataObjectDWORD(uint handle, RAM ram, uint offset) : base(handle, ram, DataObjectType.DODWORD, offset)
+        {
+        }
     }
 	/// <summary>
 	/// Data object representing an integer value for network licence counter
 	/// </summary>
 	public class DataObjectNetLicence : DataObject
     {
+        /// <summary>
+        /// Creates the data object with the given handle in the given RAM at the given offset.
+        /// </summary>
+        public DataObjectNetLicence(uint handle, RAM ram, uint offset) : base(handle, ram, DataObjectType.DONetLicence, offset)
+        {
+        }
     }
     /// <summary>
     /// Data object that stores a hashing code only. This object can be read/written in User login level, 
@@ -45,5 +57,11 @@ using RFP;
     /// </summary>
 	public class DataObjectPasswordHash : DataObject
     {
+        /// <summary>
+        /// Creates the data object with the given handle in the given RAM at the given offset.
+        /// </summary>
+        public DataObjectPasswordHash(uint handle, RAM ram, uint offset) : base(handle, ram, DataObjectType.DOPasswordHash, offset)
+        {
+        }
     }
 } // namespace CBIOS4NET

@@ -22,7 +22,12 @@ namespace CBIOS4NET
 		DONetLicence = 8,
 		DOAppHash = 11,
 		DOAppCRC = 12,
-		DOMemory = 13
+		DOMemory = 13,
+		/// <summary>
+		/// Step kinds that create no data object; their values clash with no device code.
+		/// </summary>
+		AppId = 0x100,
+		StaticMemory = 0x101
 	}
 
 	/// <summary>

@@ -326,7 +326,7 @@ namespace CBIOS4NET
             // A non-zero native result is turned into a CBIOSException by Verify. A bad index is
             // reported this way, not by a managed check.
             CBIOSException.Verify(
-                Module1.CBIOS_CBU2_LockKeyRSA(dwKeyIndex)
+                NativeMethods.CBIOS_CBU2_LockKeyRSA(dwKeyIndex)
             );
         }
         /// <summary>
@@ -348,7 +348,7 @@ namespace CBIOS4NET
                 return;
             }
             CBIOSException.Verify(
-                Module1.CBIOS_CBU2_LockKeyAES(dwKeyIndex)
+                NativeMethods.CBIOS_CBU2_LockKeyAES(dwKeyIndex)
             );
         }
         /// <summary>

@@ -97,6 +97,61 @@ namespace CBIOS4NET
 		}
 
 		/// <summary>
+		///   Read memory from an virtual memory, with the password that protects it.
+		/// </summary>
+		/// <param name="ram"><see cref="CBIOS4NET.RAM"/> to use.</param>
+		/// <param name="offset">Offset.</param>
+		/// <param name="size">Number of bytes to read. If size is 0 bytes will be read to end of virtual memory.</param>
+		/// <param name="password">Password, or null.</param>
+		/// <returns>byte[] with the requested bytes.</returns>
+		public byte[] ReadRAM(RAM ram,int offset,int size,string password)
+		{
+			if (_tc.InvokeRequired)
+			{
+				return (byte[])_tc.Invoke(new __tc_ReadRAM_deleg(ReadRAM), new object[] { ram, offset, size, password });
+			}
+			byte[] pw = PasswordBytes(password);
+			if (size == 0)
+			{
+				BoxRAMSize mem = MemorySize;
+				size = (ram == RAM.RAM1 ? mem.RAM1 : ram == RAM.RAM2 ? mem.RAM2 : mem.RAM3) - offset;
+			}
+			byte[] data = new byte[size];
+			CBIOSException.Verify(NativeMethods.CBIOS_ReadRAM((uint)ram, (uint)offset, data, (uint)size, pw, pw == null ? 0u : (uint)pw.Length));
+			return data;
+		}
+
+		/// <summary>
+		///   Write to an virtual memory, with the password that protects it.
+		/// </summary>
+		/// <param name="ram"><see cref="CBIOS4NET.RAM"/> to use.</param>
+		/// <param name="data">Bytes to write.</param>
+		/// <param name="offset">Offset where to start writing.</param>
+		/// <param name="password">Password, or null.</param>
+		public void WriteRAM(RAM ram, byte[] data,int offset,string password)
+		{
+			if (_tc.InvokeRequired)
+			{
+				_tc.Invoke(new __tc_WriteRAM_deleg(WriteRAM), new object[] { ram, data, offset, password });
+				return;
+			}
+			byte[] pw = PasswordBytes(password);
+			CBIOSException.Verify(NativeMethods.CBIOS_WriteRAM((uint)ram, (uint)offset, data, (uint)data.Length, pw, pw == null ? 0u : (uint)pw.Length));
+		}
+
+		/// <summary>
+		/// ASCII bytes of a password; a longer one than the box takes raises CBIOS4NETERR_TO_LONG_PASSWORD.
+		/// </summary>
+		static byte[] PasswordBytes(string password)
+		{
+			if (password == null)
+				return null;
+			if (password.Length > Helper.MaxPasswordLength)
+				throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_PASSWORD);
+			return System.Text.Encoding.ASCII.GetBytes(password);
+		}
+
+		/// <summary>
 		///   Lock CryptoBox temporarily
 		/// </summary>
 		/// <returns>TRUE if locked successful, else FALSE.</returns>

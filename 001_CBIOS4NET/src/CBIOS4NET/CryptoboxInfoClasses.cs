@@ -33,6 +33,16 @@ namespace CBIOS4NET
         /// Gets number of attached boxes (-1 - WinExe v3.3 or older)
         /// </summary>
         public virtual Int32 BoxCount { get { return _boxCount; } }
+
+        /// <summary>
+        /// Reads the server at a 1-based index of the last network scan of the calling thread.
+        /// </summary>
+        internal ServerInfo(int index)
+        {
+            System.Text.StringBuilder name = new System.Text.StringBuilder(256);
+            CBIOSException.Verify(NativeMethods.CBIOS_GetServerInfo(index, name, (uint)name.Capacity, out _ScanPort, out _boxCount));
+            _name = name.ToString();
+        }
     }
     /// <summary>
     /// CryptoBox session parameters.

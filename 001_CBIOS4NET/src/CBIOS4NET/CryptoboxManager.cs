@@ -25,7 +25,7 @@ namespace CBIOS4NET
         {
             // Box handles are 1-based. A count of n gives handles 1 through n, and a count of 0
             // gives an empty array.
-            int count = Module1.CBIOS_ScanBoxes();
+            int count = NativeMethods.CBIOS_ScanBoxes();
             // -1 from the native scan is the failure signal. Any other value is used directly as
             // the array length.
             if (count == -1)
@@ -48,7 +48,7 @@ namespace CBIOS4NET
             // Each open gets its own ThreadContext, so every opened box has its own dispatch
             // thread.
             ThreadContext tc = new ThreadContext();
-            OpenByIDCore(tc, wAppID);
+            try { OpenByIDCore(tc, wAppID); } catch { tc.Dispose(); throw; }
             // 0 is passed as the index when the box is not opened by index.
             return CreateOpenedBoxInstance(tc, 0u, wAppID);
         }
@@ -59,7 +59,7 @@ namespace CBIOS4NET
         public Cryptobox OpenByIndex(int iBoxIndex, ushort wAppID)
         {
             ThreadContext tc = new ThreadContext();
-            OpenByIndexCore(tc, iBoxIndex, wAppID);
+            try { OpenByIndexCore(tc, iBoxIndex, wAppID); } catch { tc.Dispose(); throw; }
             // A negative index wraps to a large uint in this cast. Only the native open checks the
             // index.
             return CreateOpenedBoxInstance(tc, (uint)iBoxIndex, wAppID);
@@ -72,7 +72,7 @@ namespace CBIOS4NET
         {
             ThreadContext tc = new ThreadContext();
             // 0 is passed as the application ID when none is given.
-            OpenByIndexCore(tc, iBoxIndex, 0);
+            try { OpenByIndexCore(tc, iBoxIndex, 0); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, (uint)iBoxIndex, 0);
         }
 
@@ -82,7 +82,7 @@ namespace CBIOS4NET
         public Cryptobox OpenByLabel(byte[] label, ushort wAppID)
         {
             ThreadContext tc = new ThreadContext();
-            OpenByLabelCore(tc, label, wAppID);
+            try { OpenByLabelCore(tc, label, wAppID); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, wAppID);
         }
 
@@ -95,7 +95,7 @@ namespace CBIOS4NET
             // label throws before any native call.
             byte[] bytes = Encoding.ASCII.GetBytes(label);
             ThreadContext tc = new ThreadContext();
-            OpenByLabelCore(tc, bytes, wAppID);
+            try { OpenByLabelCore(tc, bytes, wAppID); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, wAppID);
         }
 
@@ -105,7 +105,7 @@ namespace CBIOS4NET
         public Cryptobox OpenByLabel(byte[] label)
         {
             ThreadContext tc = new ThreadContext();
-            OpenByLabelCore(tc, label, 0);
+            try { OpenByLabelCore(tc, label, 0); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, 0);
         }
 
@@ -116,7 +116,7 @@ namespace CBIOS4NET
         {
             byte[] bytes = Encoding.ASCII.GetBytes(label);
             ThreadContext tc = new ThreadContext();
-            OpenByLabelCore(tc, bytes, 0);
+            try { OpenByLabelCore(tc, bytes, 0); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, 0);
         }
 
@@ -127,7 +127,7 @@ namespace CBIOS4NET
         {
             ThreadContext tc = new ThreadContext();
             // A negative licence number keeps its bit pattern when cast to uint.
-            OpenByNameCore(tc, (uint)dwBoxName, wAppID);
+            try { OpenByNameCore(tc, (uint)dwBoxName, wAppID); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, wAppID);
         }
 
@@ -137,7 +137,7 @@ namespace CBIOS4NET
         public Cryptobox OpenByName(int dwBoxName)
         {
             ThreadContext tc = new ThreadContext();
-            OpenByNameCore(tc, (uint)dwBoxName, 0);
+            try { OpenByNameCore(tc, (uint)dwBoxName, 0); } catch { tc.Dispose(); throw; }
             return CreateOpenedBoxInstance(tc, 0u, 0);
         }
 
@@ -164,6 +164,52 @@ namespace CBIOS4NET
             // cleanup has completed.
             Dispose(true);
             GC.SuppressFinalize(this);
+        }
+
+        /// <summary>
+        /// Longest label, in bytes, that a box holds.
+        /// </summary>
+        internal const int MaxLabelLength = 16;
+
+        /// <summary>
+        /// Builds the box object for the session just opened on tc: a CBU2Cryptobox for a CBU2 box,
+        /// else a Cryptobox. The box keeps tc. If its information cannot be read, the session is
+        /// closed and tc ended.
+        /// </summary>
+        internal static Cryptobox CreateOpenedBoxInstance(ThreadContext tc, uint index, ushort wAppID)
+        {
+            if (tc.InvokeRequired)
+            {
+                try
+                {
+                    return (Cryptobox)tc.Invoke(new CreateOpenedBoxInstanceDeleg(CreateOpenedBoxInstance), new object[] { tc, index, wAppID });
+                }
+                catch
+                {
+                    tc.Dispose();
+                    throw;
+                }
+            }
+            Cryptobox box = new Cryptobox();
+            try
+            {
+                box.ReadInfo();
+                if (box.BoxType == BoxTypeInfo.CBU2)
+                {
+                    box = new CBU2Cryptobox();
+                    box.ReadInfo();
+                }
+            }
+            catch
+            {
+                NativeMethods.CBIOS_Close();
+                NativeMethods.CBIOS_Finish();
+                throw;
+            }
+            box._tc = tc;
+            box._index = (int)index;
+            box._wAppID = wAppID;
+            return box;
         }
 
         internal delegate Cryptobox CreateOpenedBoxInstanceDeleg(ThreadContext _tc, uint Index, ushort wAppID);
@@ -207,6 +253,56 @@ namespace CBIOS4NET
             }
         }
 
+        /// <summary>
+        /// The first local manager registers for box arrival and removal notifications, which
+        /// raise CBIOSNotify; the last one released unregisters.
+        /// </summary>
+        public LocalCBManager()
+        {
+            if (System.Threading.Interlocked.Increment(ref NotifyRegistered) == 1)
+            {
+                CBIOSException.Verify(NativeMethods.CBIOS_RegisterNotify(NotifyCallback));
+            }
+            _registered = true;
+        }
+
+        private bool _registered;
+
+        private static readonly NativeMethods.CBIOSNotifyCallback NotifyCallback =
+            (count, type) => OnCBIOSNotify(new CBIOSNotifyEventArgs(count, (CBIOSBoxNotificationType)type));
+
+        private void ReleaseResources()
+        {
+            if (_registered)
+            {
+                _registered = false;
+                if (System.Threading.Interlocked.Decrement(ref NotifyRegistered) == 0)
+                {
+                    NativeMethods.CBIOS_UnregisterNotify();
+                }
+            }
+        }
+
+        private void ReleaseNativeResources()
+        {
+            ReleaseResources();
+        }
+
+        internal sealed override void OpenByLabelCore(ThreadContext tc, byte[] label, ushort wAppID)
+        {
+            if (tc.InvokeRequired)
+            {
+                tc.Invoke(new __tc_OpenByLabel_label_wAppID_deleg(OpenByLabelCore), new object[] { tc, label, wAppID });
+                return;
+            }
+            if (label.Length > MaxLabelLength)
+            {
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_LABEL);
+            }
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByLabel(label, (uint)label.Length, wAppID));
+        }
+
         internal sealed override void OpenByNameCore(ThreadContext tc, uint dwBoxName, ushort wAppID)
         {
             if (tc.InvokeRequired)
@@ -216,8 +312,8 @@ namespace CBIOS4NET
             }
             // Startup runs before every open, so each open also initialises the library first. A
             // failure in either step throws.
-            CBIOSException.Verify(Module1.CBIOS_Startup());
-            CBIOSException.Verify(Module1.CBIOS_OpenByName(dwBoxName, wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByName(dwBoxName, wAppID));
         }
 
         internal sealed override void OpenByIDCore(ThreadContext tc, ushort wAppID)
@@ -227,8 +323,8 @@ namespace CBIOS4NET
                 tc.Invoke(new __tc_OpenByID_wAppID_deleg(OpenByIDCore), new object[] { tc, wAppID });
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Startup());
-            CBIOSException.Verify(Module1.CBIOS_OpenByApp(wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByApp(wAppID));
         }
 
         internal sealed override void OpenByIndexCore(ThreadContext tc, int iBoxIndex, ushort wAppID)
@@ -238,8 +334,8 @@ namespace CBIOS4NET
                 tc.Invoke(new __tc_OpenByIndex_iBoxIndex_wAppID_deleg(OpenByIndexCore), new object[] { tc, iBoxIndex, wAppID });
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Startup());
-            CBIOSException.Verify(Module1.CBIOS_OpenByIndex(iBoxIndex, wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByIndex(iBoxIndex, wAppID));
         }
 
         /// <summary>
@@ -290,6 +386,39 @@ namespace CBIOS4NET
         internal ushort _port;
         private bool _isConnected;
 
+        /// <summary>
+        /// Creates a manager with its own thread context, on which the library is started.
+        /// </summary>
+        public NetworkCBManager()
+        {
+            _tc = new ThreadContext();
+            InitManager();
+        }
+
+        /// <summary>
+        /// Connects the session of the calling thread to the server.
+        /// </summary>
+        internal static void ConnectCore(string server, ushort port)
+        {
+            CBIOSException.Verify(NativeMethods.CBIOS_Connect(server, port));
+        }
+
+        internal sealed override void OpenByLabelCore(ThreadContext tc, byte[] label, ushort wAppID)
+        {
+            if (tc.InvokeRequired)
+            {
+                tc.Invoke(new __tc_OpenByLabel_label_wAppID_deleg(OpenByLabelCore), new object[] { tc, label, wAppID });
+                return;
+            }
+            if (label.Length > MaxLabelLength)
+            {
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_LABEL);
+            }
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
+            ConnectCore(_server, _port);
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByLabel(label, (uint)label.Length, wAppID));
+        }
+
         private void InitManager()
         {
             if (_tc.InvokeRequired)
@@ -298,7 +427,7 @@ namespace CBIOS4NET
                 // that made them. A result of 53 throws; other results are accepted here.
                 _tc.Invoke(new __tc_Init_deleg(InitManager), new object[0]);
             }
-            else if (Module1.CBIOS_Startup() == 53u)
+            else if (NativeMethods.CBIOS_Startup() == 53u)
             {
                 throw new CBIOSException(53);
             }
@@ -313,8 +442,8 @@ namespace CBIOS4NET
             }
             // The connection is closed before the library is shut down. Calling Finish first would
             // leave the disconnect with no library to call.
-            Module1.CBIOS_Disconnect();
-            Module1.CBIOS_Finish();
+            NativeMethods.CBIOS_Disconnect();
+            NativeMethods.CBIOS_Finish();
         }
 
         internal sealed override void OpenByNameCore(ThreadContext tc, uint dwBoxName, ushort wAppID)
@@ -324,11 +453,11 @@ namespace CBIOS4NET
                 tc.Invoke(new __tc_OpenByName_dwBoxName_wAppID_deleg(OpenByNameCore), new object[] { tc, dwBoxName, wAppID });
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
             // The stored server and port from the last Connect are used. Before any Connect,
             // _server is null and _port is 0.
             ConnectCore(_server, _port);
-            CBIOSException.Verify(Module1.CBIOS_OpenByName(dwBoxName, wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByName(dwBoxName, wAppID));
         }
 
         internal sealed override void OpenByIDCore(ThreadContext tc, ushort wAppID)
@@ -338,9 +467,9 @@ namespace CBIOS4NET
                 tc.Invoke(new __tc_OpenByID_wAppID_deleg(OpenByIDCore), new object[] { tc, wAppID });
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
             ConnectCore(_server, _port);
-            CBIOSException.Verify(Module1.CBIOS_OpenByApp(wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByApp(wAppID));
         }
 
         internal sealed override void OpenByIndexCore(ThreadContext tc, int iBoxIndex, ushort wAppID)
@@ -350,27 +479,26 @@ namespace CBIOS4NET
                 tc.Invoke(new __tc_OpenByIndex_iBoxIndex_wAppID_deleg(OpenByIndexCore), new object[] { tc, iBoxIndex, wAppID });
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Startup());
+            CBIOSException.Verify(NativeMethods.CBIOS_Startup());
             ConnectCore(_server, _port);
-            CBIOSException.Verify(Module1.CBIOS_OpenByIndex(iBoxIndex, wAppID));
+            CBIOSException.Verify(NativeMethods.CBIOS_OpenByIndex(iBoxIndex, wAppID));
         }
 
         private void ReleaseResources()
         {
-            FinilizeManager();
-            // FinilizeManager runs before the null check and itself uses _tc, so a null _tc throws
-            // there first.
+            // FinilizeManager itself uses _tc, so it runs only when there is a context.
             if (_tc != null)
             {
+                FinilizeManager();
                 ((IDisposable)_tc).Dispose();
             }
         }
 
         private void ReleaseNativeResources()
         {
-            FinilizeManager();
             if (_tc != null)
             {
+                FinilizeManager();
                 ((IDisposable)_tc).Dispose();
             }
         }
@@ -386,7 +514,7 @@ namespace CBIOS4NET
                 // This runs the scan on the _tc thread and returns its result unchanged.
                 return (BoxHandle[])_tc.Invoke(new __tc_ScanBoxes_deleg(ScanBoxes), new object[0]);
             }
-            int count = Module1.CBIOS_ScanBoxes();
+            int count = NativeMethods.CBIOS_ScanBoxes();
             if (count == -1)
             {
                 throw new CBIOSException(53);
@@ -417,7 +545,7 @@ namespace CBIOS4NET
                     _tc.Invoke(new __tc_ScanPortSet_deleg(v => ScanPort = v), new object[] { value });
                     return;
                 }
-                CBIOSException.Verify(Module1.CBIOS_SetScanPort(value));
+                CBIOSException.Verify(NativeMethods.CBIOS_SetScanPort(value));
             }
         }
 
@@ -462,7 +590,7 @@ namespace CBIOS4NET
                 _tc.Invoke(new __tc_Disconnect_deleg(Disconnect), new object[0]);
                 return;
             }
-            CBIOSException.Verify(Module1.CBIOS_Disconnect());
+            CBIOSException.Verify(NativeMethods.CBIOS_Disconnect());
             // The flag is cleared only after a successful native disconnect. If the disconnect
             // fails, IsConnected stays true.
             _isConnected = false;
@@ -481,7 +609,7 @@ namespace CBIOS4NET
             }
             // A negative scan time wraps to a large uint in this cast. The returned count sizes
             // the array directly.
-            int count = Module1.CBIOS_ScanNetwork((uint)dwScanTimeMs);
+            int count = NativeMethods.CBIOS_ScanNetwork((uint)dwScanTimeMs);
             ServerInfo[] servers = new ServerInfo[count];
             for (int i = 0; i < count; i++)
             {

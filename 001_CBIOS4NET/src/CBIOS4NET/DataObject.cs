@@ -5,7 +5,7 @@ namespace CBIOS4NET
 	/// <summary>
 	/// Summary description for DataObject.
 	/// </summary>
-	public abstract unsafe class DataObject : IDisposable
+	public abstract unsafe partial class DataObject : IDisposable
 	{
 		/// <summary>
 		///   VirtualMemory  where the data object resides.
@@ -62,7 +62,28 @@ namespace CBIOS4NET
 		public virtual string Name 
 		{
 			get { return _name; }
+			set
+			{
+				// A connected object also names its native reference, on the partition's thread.
+				if (value != null && value.Length > MaxNameLength)
+					throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_DO_NAME);
+				if (_tc != null)
+				{
+					if (_tc.InvokeRequired)
+					{
+						_tc.Invoke(new __tc_SetName_deleg(v => Name = v), new object[] { value });
+						return;
+					}
+					CBIOSException.Verify(NativeMethods.TEOS_DoSetName(_handle, value));
+				}
+				_name = value;
+			}
 		}
+
+		/// <summary>
+		///   Longest data object name.
+		/// </summary>
+		internal const int MaxNameLength = 16;
 
 		/// <summary>
 		///   Handle of the data object.

@@ -7,6 +7,37 @@ namespace CBIOS4NET
 	public unsafe partial class DataObjectExpirationDate : DataObject
 	{
 		/// <summary>
+		/// Creates the data object with the given handle in the given RAM at the given offset.
+		/// </summary>
+		public DataObjectExpirationDate(uint handle, RAM ram, uint offset) : base(handle, ram, DataObjectType.DOExpirationDate, offset)
+		{
+		}
+
+		public unsafe void Inc(uint days)
+		{
+			if (_tc.InvokeRequired)
+			{
+				_tc.Invoke(new __tc_Inc_deleg(this.Inc), new object[] { days });
+			}
+			else
+			{
+				CBIOSException.Verify(NativeMethods.TEOS_DoInc(_handle, days));
+			}
+		}
+
+		public unsafe void Dec(uint days)
+		{
+			if (_tc.InvokeRequired)
+			{
+				_tc.Invoke(new __tc_Dec_deleg(this.Dec), new object[] { days });
+			}
+			else
+			{
+				CBIOSException.Verify(NativeMethods.TEOS_DoDec(_handle, days));
+			}
+		}
+
+		/// <summary>
 		///   Verify time limit constrained objects.
 		/// </summary>
 		/// <returns>

@@ -48,7 +48,7 @@ namespace CBIOS4NET
             _ram1 = 0;
             _ram2 = 0;
             _ram3 = 0;
-            CBIOSException.Verify(Module1.TEOS_DoClearReferences());
+            CBIOSException.Verify(NativeMethods.TEOS_DoClearReferences());
             _isConnected = false;
         }
         
@@ -84,7 +84,7 @@ namespace CBIOS4NET
                     return;
                 }
                 // Native references are cleared before the local list, so both end empty together.
-                CBIOSException.Verify(Module1.TEOS_DoClearReferences());
+                CBIOSException.Verify(NativeMethods.TEOS_DoClearReferences());
             }
             _DOList.Clear();
         }
@@ -132,7 +132,7 @@ namespace CBIOS4NET
                 }
                 // A nonzero native status returns false without throwing. The item then stays in
                 // the list and keeps its _tc.
-                if (Module1.TEOS_DoDeleteReference(item._handle) != 0)
+                if (NativeMethods.TEOS_DoDeleteReference(item._handle) != 0)
                     return false;
                 item._tc = null;
             }
@@ -150,7 +150,7 @@ namespace CBIOS4NET
         }
         private void CreateRef(DataObject item)
         {
-            CBIOSException.Verify(Module1.TEOS_DoCreateReference(item._handle, (uint)item._type, (uint)item._ram, item._offset, 0));
+            CBIOSException.Verify(NativeMethods.TEOS_DoCreateReference(item._handle, (uint)item._type, (uint)item._ram, item._offset, 0));
             // Assigning Name to itself runs its setter again now that the native reference exists.
             item.Name = item.Name;
         }
@@ -160,12 +160,59 @@ namespace CBIOS4NET
         #region Connect/disconnect
         [return: MarshalAs(UnmanagedType.U1)]
         private delegate bool __tc_Connect_deleg(Cryptobox box);
+
+        /// <summary>
+        /// Connects the partition to the application area of a box opened with an application id:
+        /// the partition takes the box's thread context, its app id and RAM sizes, and creates a
+        /// native reference for every listed object. Returns false when already connected.
+        /// </summary>
+        [return: MarshalAs(UnmanagedType.U1)]
+        public bool Connect(Cryptobox box)
+        {
+            if (box._tc == null || box.ReadOnly)
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_APP_NOT_OPENED);
+            if (box._tc.InvokeRequired)
+            {
+                return (bool)box._tc.Invoke(new __tc_Connect_deleg(Connect), new object[] { box });
+            }
+            if (_isConnected)
+                return false;
+            BoxRAMSize size = box.MemorySize;
+            _tc = box._tc;
+            _appId = box._wAppID;
+            _ram1 = (ushort)size.RAM1;
+            _ram2 = (ushort)size.RAM2;
+            _ram3 = (ushort)size.RAM3;
+            foreach (DataObject item in _DOList)
+            {
+                item._tc = _tc;
+                CreateRef(item);
+            }
+            _isConnected = true;
+            return true;
+        }
         #endregion
 
         #region Save/load
         private delegate void __tc_Load_deleg(byte[] source);
 
         private delegate byte[] __tc_Save_deleg();
+
+        /// <summary>
+        /// Serialises the native reference map of the connected partition.
+        /// </summary>
+        public byte[] Save()
+        {
+            if (_tc.InvokeRequired)
+            {
+                return (byte[])_tc.Invoke(new __tc_Save_deleg(Save), new object[0]);
+            }
+            uint size = 0;
+            CBIOSException.Verify(NativeMethods.TEOS_DoSaveReferences(null, ref size));
+            byte[] map = new byte[size];
+            CBIOSException.Verify(NativeMethods.TEOS_DoSaveReferences(map, ref size));
+            return map;
+        }
         #endregion
 
         #region Transaction mark support
@@ -181,7 +228,7 @@ namespace CBIOS4NET
                     _tc.Invoke(new __tc_SetTransactionMark_deleg(mark => TransactionMark = mark), new object[] { value });
                     return;
                 }
-                CBIOSException.Verify(Module1.CBIOS_SetTransactionMark(value));
+                CBIOSException.Verify(NativeMethods.CBIOS_SetTransactionMark(value));
             }
         }
         private delegate void __tc_SetTransactionMark_deleg(uint value);

@@ -114,8 +114,9 @@ namespace CBIOS4NET
 					catch (Exception e)
 					{
 						// DynamicInvoke wraps errors in TargetInvocationException, so the inner
-						// exception is kept as the real cause.
-						_resonseException = e.InnerException;
+						// exception is kept as the real cause; an error of DynamicInvoke itself has
+						// no inner exception and is kept as it is.
+						_resonseException = e.InnerException ?? e;
 					}
 					finally
 					{

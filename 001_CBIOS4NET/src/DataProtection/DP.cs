@@ -27,12 +27,12 @@ namespace DataProtection
         }
 
         /// <summary>
-        /// Gets the type of the encryption key. Currently, always returns DPEncryptionKeyType.ENCR_KEY_LANGUAGE_KEY.
+        /// Gets the type of the encryption key. Currently, always returns DPEncryptionKeyType.RIJNDAEL_256_OFB.
         /// </summary>
         /// <value>The encryption key type.</value>
         public virtual DPEncryptionKeyType KeyType
         {
-            get { return DPEncryptionKeyType.ENCR_KEY_LANGUAGE_KEY; }
+            get { return DPEncryptionKeyType.RIJNDAEL_256_OFB; }
         }
         /// <summary>
         /// Gets or sets the value of encryption key.
@@ -58,18 +58,17 @@ namespace DataProtection
         }
 
         /// <summary>
-        /// This writes the native struct as three 32-bit slots: type, length and a buffer pointer.
-        /// The pointer goes through an int cast, which holds a full address only in a 32-bit
-        /// process.
+        /// This writes the native struct through its fields: type, length and a pointer-sized
+        /// buffer pointer.
         /// </summary>
         internal unsafe void Save(SMRX_DP_ENCR_KEY_INFO* key)
         {
-            *((int*)key) = (int)DPEncryptionKeyType.ENCR_KEY_LANGUAGE_KEY; //key->KeyType
-            *((int*)key + 1) = _keyValue.Length; //key->KeyLength 
+            key->KeyType = (int)DPEncryptionKeyType.RIJNDAEL_256_OFB;
+            key->KeyLength = _keyValue.Length;
             // The native buffer allocated here belongs to the struct until FreeMem releases it.
             // Each Save needs exactly one FreeMem.
-            void* vp = Module1.fe((uint)_keyValue.Length);
-            *((int*)key + 2) = (int)vp; //key->KeyValue
+            void* vp = NativeMethods.fe((uint)_keyValue.Length);
+            key->KeyValue = new IntPtr(vp);
             IntPtr p = new IntPtr(vp);
             Marshal.Copy(_keyValue, 0, p, _keyValue.Length);
         }
@@ -78,8 +77,8 @@ namespace DataProtection
             // This frees the buffer from the pointer slot and zeroes the length. The pointer slot
             // itself is left as it was, so a second FreeMem on the same struct would free it
             // again.
-            Module1.ff(*((int*)key + 2)); //key->KeyValue
-            *((int*)key + 1) = 0; //key->KeyLength 
+            NativeMethods.ff(key->KeyValue);
+            key->KeyLength = 0;
         }
     }
 

@@ -36,6 +36,14 @@ namespace DataProtection
 		}
 
 		/// <summary>
+		///   CryptoBox DP exception constructor for an error raised by this wrapper itself.
+		/// </summary>
+		/// <param name="code">Error code.</param>
+		public DPException(DSCode code) : this((int)code)
+		{
+		}
+
+		/// <summary>
 		///   DP error code.
 		/// </summary>
 		/// <value>DP error code.</value>

@@ -3,6 +3,7 @@ using System.Diagnostics;
 using System.Runtime.InteropServices;
 using System.Runtime.CompilerServices;
 using System.Collections.Generic;
+using CBIOS4NET;
 
 namespace DataProtection
 {
@@ -67,8 +68,15 @@ public enum DPErrorCode
     UNSUPPORTED_KEY = 770
 };
 
-public class DPEncryptionKey
+/// <summary>
+/// Errors raised by this wrapper itself, numbered after the DPErrorCode values.
+/// </summary>
+public enum DSCode
 {
+    /// <summary>
+    /// The encryption key value is not 32 bytes long.
+    /// </summary>
+    DP_NO_VALUE = 771
 }
 
 /// <summary>
@@ -185,6 +193,29 @@ public partial class DPFilter : IDisposable
     }
 
     #endregion
+
+    /// <summary>
+    /// Starts the filter for the process: the key is saved into the native key structure, whose
+    /// buffer is freed in all cases, and the handle the driver returns is kept.
+    /// </summary>
+    internal unsafe void Start(DPProcess process, uint timeout)
+    {
+        if (IsActive)
+            throw new DPException((int)DPErrorCode.FILTER_ALREADY_STARTED);
+        SMRX_DP_ENCR_KEY_INFO info;
+        _key.Save(&info);
+        try
+        {
+            uint handle;
+            DPException.Verify(NativeMethods.SMRX_DP_StartFiltering((uint)process._process.Id, _encryptedFile,
+                _createSignature ? _signatureFile : null, &info, timeout, out handle));
+            filterHandle = handle;
+        }
+        finally
+        {
+            DPEncryptionKey.FreeMem(&info);
+        }
+    }
 
     protected DPEncryptionKey _key;
     protected string _encryptedFile;

@@ -44,6 +44,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepExpirationDate : ActivationRecordStep
     {
+        public StepExpirationDate()
+        {
+            _doType = DataObjectType.DOExpirationDate;
+        }
         private System.DateTime _date;
         private uint? _days;
         public virtual System.DateTime ExpirationDate
@@ -118,6 +122,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepNumberOfDays : ActivationRecordStep
     {
+        public StepNumberOfDays()
+        {
+            _doType = DataObjectType.DONumberOfDays;
+        }
         private uint _days;
         public virtual uint Value
         {
@@ -152,6 +160,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepTimeAllowed : ActivationRecordStep
     {
+        public StepTimeAllowed()
+        {
+            _doType = DataObjectType.DOTimeAllowed;
+        }
         private uint _time;
         public virtual uint Value
         {
@@ -186,6 +198,10 @@ namespace CBIOS4NET.RFP
 
     public class StepRunCounter : ActivationRecordStep
     {
+        public StepRunCounter()
+        {
+            _doType = DataObjectType.DORunCounter;
+        }
         private uint _counter;
         public virtual uint Value
         {
@@ -222,6 +238,12 @@ namespace CBIOS4NET.RFP
     }
     public class StepDWORD : ActivationRecordStep
     {
+        public StepDWORD()
+        {
+            _doType = DataObjectType.DODWORD;
+            // This step has no Action property; it always sets.
+            _actionType = ActionType.DO_SET;
+        }
         private uint _value;
         public virtual uint Value
         {
@@ -244,6 +266,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepPasswordHash : ActivationRecordStep
     {
+        public StepPasswordHash()
+        {
+            _doType = DataObjectType.DOPasswordHash;
+        }
         private string _password;
         public virtual string Value
         {
@@ -283,6 +309,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepAppNameHash : ActivationRecordStep
     {
+        public StepAppNameHash()
+        {
+            _doType = DataObjectType.DOAppHash;
+        }
         private string _path;
         public virtual string Value
         {
@@ -321,6 +351,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepAppCRC : ActivationRecordStep
     {
+        public StepAppCRC()
+        {
+            _doType = DataObjectType.DOAppCRC;
+        }
         private string _path;
         public virtual string Value
         {
@@ -358,6 +392,12 @@ namespace CBIOS4NET.RFP
     }
     public class StepMemory : ActivationRecordStep
     {
+        public StepMemory()
+        {
+            _doType = DataObjectType.DOMemory;
+            // This step has no Action property; it always sets.
+            _actionType = ActionType.DO_SET;
+        }
         private byte[] _memory;
 
         private uint _internalOffset;
@@ -391,6 +431,10 @@ namespace CBIOS4NET.RFP
     }
     public class StepNetLicence : ActivationRecordStep
     {
+        public StepNetLicence()
+        {
+            _doType = DataObjectType.DONetLicence;
+        }
         private uint _licences;
         public virtual uint Licences
         {
@@ -857,30 +901,31 @@ namespace CBIOS4NET.RFP
                 for (int stp = 0; stp < records[rec].Count; stp++)
                 {
                     ActivationRecordStep step = records[rec][stp];
+                    newObj = null;
                     switch (step._doType)
                     {
-                        case DataObjectType.ExpirationDate:
+                        case DataObjectType.DOExpirationDate:
                             newObj = new DataObjectExpirationDate(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.NumberOfDays:
+                        case DataObjectType.DONumberOfDays:
                             newObj = new DataObjectNumberOfDays(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.RunCounter:
+                        case DataObjectType.DORunCounter:
                             newObj = new DataObjectRunCounter(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.TimeAllowed:
+                        case DataObjectType.DOTimeAllowed:
                             newObj = new DataObjectTimeAllowed(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.PasswordHash:
+                        case DataObjectType.DOPasswordHash:
                             newObj = new DataObjectPasswordHash(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.Memory:
+                        case DataObjectType.DOMemory:
                             newObj = new DataObjectMemory(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.NetLicence:
+                        case DataObjectType.DONetLicence:
                             newObj = new DataObjectNetLicence(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.DWORD:
+                        case DataObjectType.DODWORD:
                             newObj = new DataObjectDWORD(step.Handle, step.RamNumber, step.Offset);
                             break;
                         // AppId and StaticMemory steps create no new object in this switch.
@@ -890,17 +935,97 @@ namespace CBIOS4NET.RFP
                         case DataObjectType.StaticMemory:
                             // Not supported
                             break;
-                        case DataObjectType.AppNameHash:
+                        case DataObjectType.DOAppHash:
                             newObj = new DataObjectAppNameHash(step.Handle, step.RamNumber, step.Offset);
                             break;
-                        case DataObjectType.AppCRC:
+                        case DataObjectType.DOAppCRC:
                             newObj = new DataObjectAppCRC(step.Handle, step.RamNumber, step.Offset);
                             break;
                     }
-                    newPart.Add(newObj);
+                    if (newObj != null)
+                        newPart.Add(newObj);
                 }
             }
-            return newPart.Save();
+            byte[] map = newPart.Save();
+            // The temporary partition drops its references, and its thread ends.
+            newPart.Dispose();
+            newPart._tc.Dispose();
+            return map;
+        }
+
+        /// <summary>
+        /// Builds the activation code on tc, which it then ends: the reference map of all steps,
+        /// each record with its app id (and an ActivationRecordEx's update mode and RAM sizes),
+        /// each step with its handle, type, action, RAM, offset, parameter and payload, the
+        /// transaction mark and the keys.
+        /// </summary>
+        private static byte[] MakeActivationCodeCore(ThreadContext tc, uint transactionMark, DecryptKeys keys, RijndaelCryptKey keySession, RijndaelCryptKey keyPrivate, ActivationRecord[] records)
+        {
+            if (tc.InvokeRequired)
+            {
+                try
+                {
+                    return (byte[])tc.Invoke(new MakeActivationCodeCoreDeleg(MakeActivationCodeCore), new object[] { tc, transactionMark, keys, keySession, keyPrivate, records });
+                }
+                finally
+                {
+                    tc.Dispose();
+                }
+            }
+            byte[] map = CreateMap(records);
+            RFP_ACTIVATION_RECORD[] recs = new RFP_ACTIVATION_RECORD[records.Length];
+            List<RFP_ACTIVATION_STEP> steps = new List<RFP_ACTIVATION_STEP>();
+            List<byte> stepData = new List<byte>();
+            for (int rec = 0; rec < records.Length; rec++)
+            {
+                recs[rec].AppId = records[rec].AppId;
+                recs[rec].StepCount = (uint)records[rec].Count;
+                ActivationRecordEx ex = records[rec] as ActivationRecordEx;
+                if (ex != null)
+                {
+                    recs[rec].Extended = 1;
+                    recs[rec].UpdateMode = (uint)ex.UpdateMode;
+                    recs[rec].NewRAM1Size = ex.NewRAM1Size;
+                    recs[rec].NewRAM2Size = ex.NewRAM2Size;
+                    recs[rec].NewRAM3Size = ex.NewRAM3Size;
+                    recs[rec].CheckRAM1Size = ex.CheckRAM1Size ?? uint.MaxValue;
+                    recs[rec].CheckRAM2Size = ex.CheckRAM2Size ?? uint.MaxValue;
+                    recs[rec].CheckRAM3Size = ex.CheckRAM3Size ?? uint.MaxValue;
+                }
+                for (int stp = 0; stp < records[rec].Count; stp++)
+                {
+                    ActivationRecordStep step = records[rec][stp];
+                    // Data is read first: it sets the step's parameter.
+                    byte[] data = step.Data;
+                    RFP_ACTIVATION_STEP s = new RFP_ACTIVATION_STEP();
+                    s.Handle = step._handle;
+                    s.DOType = (uint)step._doType;
+                    s.Action = (uint)step._actionType;
+                    s.RAM = (uint)step._ram;
+                    s.Offset = step._offset;
+                    s.Parameter = step._dwParameter;
+                    s.DataOffset = (uint)stepData.Count;
+                    s.DataLength = (uint)data.Length;
+                    steps.Add(s);
+                    stepData.AddRange(data);
+                }
+            }
+            byte[] pub = keys == null ? null : keys.RSAUserPublicKey;
+            byte[] priv = keys == null ? null : keys.RSADistribPrivateKey;
+            byte[] sdata = stepData.ToArray();
+            RFP_ACTIVATION_STEP[] sarr = steps.ToArray();
+            uint size = 0;
+            for (byte[] code = null; ; code = new byte[size])
+            {
+                CBIOSException.Verify(NativeMethods.RFP_MakeActivationCode(transactionMark, map, (uint)map.Length,
+                    recs, (uint)recs.Length, sarr, (uint)sarr.Length, sdata, (uint)sdata.Length,
+                    pub, pub == null ? 0u : (uint)pub.Length, priv, priv == null ? 0u : (uint)priv.Length,
+                    keySession == null ? null : keySession.EncryptionKey, keySession == null ? null : keySession.InitializationVector,
+                    keyPrivate == null ? null : keyPrivate.EncryptionKey, keyPrivate == null ? null : keyPrivate.InitializationVector,
+                    code, ref size));
+                if (code != null)
+                    return code;
+            }
         }
     }
 }

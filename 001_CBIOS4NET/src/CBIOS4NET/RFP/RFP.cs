@@ -22,7 +22,7 @@ namespace CBIOS4NET.RFP
         internal unsafe byte* get_data()
         {
             // An empty Value asks the allocator for 0 bytes. The copy then writes nothing.
-            void* vp = Module1.fe((uint)Value.Length);
+            void* vp = NativeMethods.fe((uint)Value.Length);
             _data = (byte*)vp;
             IntPtr p = new IntPtr(vp);
             Marshal.Copy(Value, 0, p, Value.Length);
@@ -37,7 +37,7 @@ namespace CBIOS4NET.RFP
         {
             if (_data != null)
             {
-                Module1.delete(_data);
+                NativeMethods.delete(_data);
                 _data = null;
             }
         }
@@ -93,7 +93,7 @@ namespace CBIOS4NET.RFP
             {
                 if (_data != null)
                 {
-                    Module1.delete(_data);
+                    NativeMethods.delete(_data);
                     _data = null;
                 }
             }
@@ -164,6 +164,31 @@ namespace CBIOS4NET.RFP
         }
 
         /// <summary>
+        /// Loads the request data; keys may be null. The fields the request carries, as its mask
+        /// says, are filled and the others stay null.
+        /// </summary>
+        public unsafe void Load(byte[] data, DecryptKeys keys)
+        {
+            FreeRequest();
+            byte[] pub = keys == null ? null : keys.RSAUserPublicKey;
+            byte[] priv = keys == null ? null : keys.RSADistribPrivateKey;
+            void* h = null;
+            RFP_REQUEST_INFO info;
+            CBIOSException.Verify(NativeMethods.RFP_RequestLoad(data, (uint)data.Length, pub, pub == null ? 0u : (uint)pub.Length,
+                priv, priv == null ? 0u : (uint)priv.Length, &h, &info));
+            hRequest = h;
+            _mask = (RequestEncryptionMask)info.Mask;
+            if (CheckMask(info.Mask, (uint)RequestEncryptionMask.REQUEST_TRANS_MARK))
+                _transactionMark = info.TransactionMark;
+            if (CheckMask(info.Mask, (uint)RequestEncryptionMask.REQUEST_USER_ID))
+                _userId = info.UserId;
+            if (CheckMask(info.Mask, (uint)RequestEncryptionMask.REQUEST_PROJ_ID))
+                _projectId = info.ProjectId;
+            if (CheckMask(info.Mask, (uint)RequestEncryptionMask.REQUEST_PARAM))
+                _userParameter = info.UserParameter;
+        }
+
+        /// <summary>
         /// Gets the transaction mark.
         /// </summary>
         public virtual uint? TransactionMark
@@ -211,7 +236,7 @@ namespace CBIOS4NET.RFP
         {
             if (hRequest != null)
             {
-                CBIOSException.Verify(Module1.RFP_RequestFree(hRequest));
+                CBIOSException.Verify(NativeMethods.RFP_RequestFree(hRequest));
                 hRequest = null;
             }
             // The fields are cleared so values from a previous load cannot appear after the
@@ -263,6 +288,72 @@ namespace CBIOS4NET.RFP
         /// Duplicates and nulls are not rejected.
         /// </summary>
         private List<RequestParameter> _parameters;
+
+        /// <summary>
+        /// Creates an empty builder.
+        /// </summary>
+        public RequestBuilder()
+        {
+            _parameters = new List<RequestParameter>();
+        }
+
+        /// <summary>
+        /// Builds the request on tc, which it then ends: for the box's licence number and
+        /// developer id, with the base parameters that are set, the user password and every
+        /// parameter's id, flag and value.
+        /// </summary>
+        private static unsafe byte[] MakeRequestCore(ThreadContext tc, BoxInfo box, IRequestBaseParameters baseParams, string UPW, RequestParameter[] @params)
+        {
+            if (tc.InvokeRequired)
+            {
+                try
+                {
+                    return (byte[])tc.Invoke(new MakeRequestCoreDeleg(MakeRequestCore), new object[] { tc, box, baseParams, UPW, @params });
+                }
+                finally
+                {
+                    tc.Dispose();
+                }
+            }
+            if (UPW != null && UPW.Length > Helper.MaxPasswordLength)
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_PASSWORD);
+            byte[] upw = UPW == null ? null : System.Text.Encoding.ASCII.GetBytes(UPW);
+            uint boxName = (uint)box.BoxName;
+            uint developerId = (uint)box.DeveloperID;
+            // Only the parameters that are set can be used.
+            uint mask = (uint)baseParams.NotEncryptedMask;
+            if (!baseParams.UserId.HasValue) mask &= ~(uint)RequestEncryptionMask.REQUEST_USER_ID;
+            if (!baseParams.ProjectId.HasValue) mask &= ~(uint)RequestEncryptionMask.REQUEST_PROJ_ID;
+            if (!baseParams.UserParameter.HasValue) mask &= ~(uint)RequestEncryptionMask.REQUEST_PARAM;
+            RFP_REQUEST_PARAM[] native = new RFP_REQUEST_PARAM[@params.Length];
+            try
+            {
+                for (int i = 0; i < @params.Length; i++)
+                {
+                    byte[] guid = @params[i].Guid.ToByteArray();
+                    _GUID g;
+                    Marshal.Copy(guid, 0, (IntPtr)(&g), guid.Length);
+                    native[i].Guid = g;
+                    native[i].Encrypted = @params[i].Encrypted ? 1u : 0u;
+                    native[i].Length = (uint)@params[i].Value.Length;
+                    native[i].Data = @params[i].get_data();
+                }
+                uint size = 0;
+                for (byte[] request = null; ; request = new byte[size])
+                {
+                    CBIOSException.Verify(NativeMethods.RFP_MakeRequest(boxName, developerId, mask,
+                        baseParams.UserId ?? 0, baseParams.ProjectId ?? 0, baseParams.UserParameter ?? 0,
+                        upw, upw == null ? 0u : (uint)upw.Length, native, (uint)native.Length, request, ref size));
+                    if (request != null)
+                        return request;
+                }
+            }
+            finally
+            {
+                for (int i = 0; i < @params.Length; i++)
+                    @params[i].free_data();
+            }
+        }
 
         /// <summary>
         /// Makes a request for the specified box.

@@ -1,0 +1,39 @@
+''' <summary>Detail options of the report dialog: what the report prints besides the groups.</summary>
+Public Class RapportDetailForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ChkImprimerDetail As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkImprimerCanaux As System.Windows.Forms.CheckBox
+
+    Public Sub New()
+        Me.ChkImprimerDetail = New System.Windows.Forms.CheckBox()
+        Me.ChkImprimerCanaux = New System.Windows.Forms.CheckBox()
+        Me.SuspendLayout()
+        '
+        'ChkImprimerDetail
+        '
+        Me.ChkImprimerDetail.AutoSize = True
+        Me.ChkImprimerDetail.Location = New System.Drawing.Point(4, 6)
+        Me.ChkImprimerDetail.Name = "ChkImprimerDetail"
+        Me.ChkImprimerDetail.TabIndex = 0
+        Me.ChkImprimerDetail.Text = "Print the detail"
+        '
+        'ChkImprimerCanaux
+        '
+        Me.ChkImprimerCanaux.AutoSize = True
+        Me.ChkImprimerCanaux.Location = New System.Drawing.Point(4, 30)
+        Me.ChkImprimerCanaux.Name = "ChkImprimerCanaux"
+        Me.ChkImprimerCanaux.TabIndex = 1
+        Me.ChkImprimerCanaux.Text = "Print the channels"
+        '
+        'RapportDetailForm
+        '
+        Me.ClientSize = New System.Drawing.Size(406, 56)
+        Me.Controls.Add(Me.ChkImprimerDetail)
+        Me.Controls.Add(Me.ChkImprimerCanaux)
+        Me.Name = "RapportDetailForm"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
+End Class
