@@ -4,7 +4,7 @@ Partial Public Class GlobalForm
     ''' <summary>The document uses its own (local) channel lists rather than the global ones.</summary>
     Public CanauxTVLocal As Boolean
     Public CanauxTVLocalFileName As String = ""
-    Public mDocumentCanauxTVEnabled As Boolean
+    Public mDocumentCanauxTVEnabled As Boolean = True
     Public mEnTournéeItem_List As New List(Of Object)
 
     Public mVideoStandard As StandardVideo = My.Settings.StandardVideo

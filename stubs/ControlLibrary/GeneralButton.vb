@@ -50,6 +50,8 @@ Namespace RegisControlLibrary
             If e.Button = MouseButtons.Left Then mPressed = True
             Invalidate()
             MyBase.OnMouseDown(e)
+            ' A Button raises no DoubleClick of its own; the library's buttons do.
+            If e.Clicks = 2 Then OnDoubleClick(EventArgs.Empty)
         End Sub
 
         Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
@@ -67,6 +69,11 @@ Namespace RegisControlLibrary
         ''' <summary>The first colour that is set, or the fallback.</summary>
         Protected Shared Function Pick(c As Color, fallback As Color) As Color
             Return If(c.IsEmpty, fallback, c)
+        End Function
+
+        ''' <summary>The colour a little darker (pressed look).</summary>
+        Protected Shared Function Shade(c As Color) As Color
+            Return Color.FromArgb(c.A, c.R * 7 \ 8, c.G * 7 \ 8, c.B * 7 \ 8)
         End Function
 
         ''' <summary>A rectangle with rounded corners (radius 0 gives a plain rectangle).</summary>

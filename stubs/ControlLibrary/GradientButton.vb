@@ -136,13 +136,13 @@ Namespace RegisControlLibrary
                 c2 = Pick(DisabledEndColor, Color.WhiteSmoke)
                 border = Pick(DisabledBorderColor, Color.DarkGray)
             ElseIf mPressed OrElse mChecked Then
-                c1 = Pick(PressedStartColor, mEnd)
-                c2 = Pick(PressedEndColor, mStart)
+                c1 = Pick(PressedStartColor, Shade(mEnd))
+                c2 = Pick(PressedEndColor, Shade(mStart))
                 border = Pick(PressedBorderColor, border)
             ElseIf mHover Then
                 c1 = Pick(HoverStartColor, c1)
                 c2 = Pick(HoverEndColor, c2)
-                border = Pick(HoverBorderColor, border)
+                border = Pick(HoverBorderColor, SystemColors.Highlight)
             End If
             If Focused AndAlso Not FocusBorderColor.IsEmpty Then border = FocusBorderColor
 

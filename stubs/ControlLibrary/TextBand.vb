@@ -67,6 +67,12 @@ Namespace RegisControlLibrary
         Public GradientStartColor As Color = Color.Gainsboro, GradientEndColor As Color = Color.White
         Public HeaderStartColor As Color = Color.WhiteSmoke, HeaderEndColor As Color = Color.WhiteSmoke, ButtonBackColor As Color = Color.WhiteSmoke
 
+        Protected Overrides ReadOnly Property DefaultSize As Size
+            Get
+                Return New Size(200, 60)
+            End Get
+        End Property
+
         Public Overrides ReadOnly Property DisplayRectangle As Rectangle
             Get
                 Return New Rectangle(MarginLeft, MarginTop, Math.Max(0, Width - MarginLeft - MarginRight),
@@ -114,7 +120,7 @@ Namespace RegisControlLibrary
                 g.Clip = oldClip
             End Using
             GeneralButton.DrawFrame(g, rect, radius, BorderColor, BorderWidth)
-            If Focused AndAlso ShowFocusCues Then
+            If Focused Then
                 Dim fr As Rectangle = rect
                 fr.Inflate(-BorderWidth - 1, -BorderWidth - 1)
                 ControlPaint.DrawFocusRectangle(g, fr)
