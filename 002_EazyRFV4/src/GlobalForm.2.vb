@@ -27,7 +27,7 @@ Partial Public Class GlobalForm
     '''Dessine l' en-tête du fichier PDF.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub AddHeaderInfos(ByVal e As XGraphics)
+    Private Sub AddHeaderInfos(ByRef e As XGraphics)
         Dim myBorderBox As XPen
         Dim mySizeSousTitre As XSize
         Dim myFontLabel As XFont
@@ -183,16 +183,50 @@ Partial Public Class GlobalForm
         End If
     End Sub
 
+    ''' <summary>
+    ''' Height of the rows of the header-infos box in hundredths of an inch, and their number added
+    ''' to nbLines: the title if there is one, and each field shown (filled, or empty ones not hidden).
+    ''' </summary>
     Private Function GetHeaderHeight(ByRef nbLines As Integer) As Double
-        Return 0
+        Dim hauteur As Double = 0
+        dbl_HeightTitleTest = 24
+        dbl_HeightLine = 15
+        dbl_HeightZoneInfos = 4
+        dbl_HeightMarge = 12
+        If Len(ReportConfig.Current.Title) > 0 Then
+            nbLines += 1
+            hauteur += dbl_HeightTitleTest
+        End If
+        For Each valeur As String In {RapportVersion, RapportEvent, RapportClient, RapportVille, RapportDate, RapportContact, RapportTel, RapportEmail}
+            If Len(valeur) > 0 Or Not ReportConfig.Current.HideEmptyFields Then
+                nbLines += 1
+                hauteur += dbl_HeightLine
+            End If
+        Next
+        Return hauteur / dbl_COEF
     End Function
 
-    Private Sub CheckNewPage(ByVal e As XGraphics, ByVal hauteur As Integer, ByVal marge As Integer, ByVal forcer As Boolean)
+    ''' <summary>
+    ''' Goes on at the top of a new page when hauteur points, with marge more below, do not fit
+    ''' between dbl_PosY and the foot of the page, or when forcer is set.
+    ''' </summary>
+    Private Sub CheckNewPage(ByRef e As XGraphics, ByVal hauteur As Integer, ByVal marge As Integer, ByVal forcer As Boolean)
+        If forcer Or (dbl_PosY + hauteur + marge > PrntPageBasY - 4 And dbl_PosY > PrntMargeHaut) Then
+            PrntNouvellePage(e)
+            dbl_PosY = PrntNextLineYPos
+        End If
     End Sub
 
+    ''' <summary>s cut (ending in "...") to be at most maxWidth wide in font f; "" for Nothing or no room.</summary>
     Private Function TruncateText(ByVal s As String, ByVal e As XGraphics, ByVal f As XFont, ByVal maxWidth As Integer) As String
-        If s Is Nothing Then Return ""
-        Return s
+        If s Is Nothing Or maxWidth <= 0 Then Return ""
+        If e.MeasureString(s, f).Width <= maxWidth Then Return s
+        Dim n As Integer = s.Length
+        Do While n > 0 AndAlso e.MeasureString(s.Substring(0, n) & "...", f).Width > maxWidth
+            n -= 1
+        Loop
+        If e.MeasureString(s.Substring(0, n) & "...", f).Width > maxWidth Then Return ""
+        Return s.Substring(0, n) & "..."
     End Function
 
 End Class

@@ -200,6 +200,9 @@ Partial Public Class GlobalForm
         PdfChart.SecuritySettings.PermitFormsFill = False
         PdfChart.SecuritySettings.PermitFullQualityPrint = True
         PdfChart.SecuritySettings.PermitAccessibilityExtractContent = False
+        ' The permissions hold only in a protected document: an owner password that nobody is
+        ' given protects it, and the file still opens without a password.
+        PdfChart.SecuritySettings.OwnerPassword = Guid.NewGuid().ToString()
 
         PdfPage = PdfChart.AddPage()
         PdfPage.Height = HauteurPage
@@ -311,25 +314,186 @@ Partial Public Class GlobalForm
         End Function
     End Class
 
+    ' Lignes dessinées sur la page depuis son en-tête, et canaux TV à imprimer
+    Private PrntLignesPage As Integer
+    Private PrntCanaux As New List(Of CanalTV_Item)
+
+    ''' <summary>
+    ''' Page 1: the logo (if asked) above the header; the channels to print (the selected TV channels
+    ''' of the current standard); and the number of pages, which the footers show from page 1 on.
+    ''' </summary>
     Private Sub PrntDessinePremierePage(ByVal Gfx As XGraphics)
-        PrntNbTotalPages = 1
+        If RapportParams.Courant.ImprimerLogo Then
+            Dim flux As New System.IO.MemoryStream
+            RapportParams.Courant.Logo.Save(flux, Imaging.ImageFormat.Png)
+            Gfx.DrawImage(XImage.FromStream(flux), PrntLogoX, PrntNextLineYPos, PrntLogoLargeurDessin, PrntLogoHauteurDessin)
+            PrntNextLineYPos += PrntLogoHauteurDessin + 10
+        End If
+        PrntCanaux.Clear()
+        Select Case My.Settings.StandardVideo
+            Case StandardVideo.NTSC : PrntCanaux.AddRange(GlobalVariables.CanauxNTSC)
+            Case StandardVideo.PALBG : PrntCanaux.AddRange(GlobalVariables.CanauxPALBG)
+            Case StandardVideo.PALI : PrntCanaux.AddRange(GlobalVariables.CanauxPALI)
+            Case Else : PrntCanaux.AddRange(GlobalVariables.CanauxSECAML)
+        End Select
+        PrntCanaux.RemoveAll(Function(c) Not c.Selected)
+        PrntChInfosCount = PrntCanaux.Count
+        PrntNbTotalPages = PrntCompterPages()
     End Sub
 
-    Private Sub PrntDessineEnTete(ByVal Gfx As XGraphics)
+    ''' <summary>
+    ''' Number of pages of the report: the layout of OnSavePDF_Execute run on scratch pages. The
+    ''' cursor and the indexes are then put back for the real run.
+    ''' </summary>
+    Private Function PrntCompterPages() As Integer
+        Dim doc As PdfDocument = PdfChart
+        Dim page As PdfPage = PdfPage
+        Dim y As Double = PrntNextLineYPos
+        PdfChart = New PdfDocument
+        PdfPage = PdfChart.AddPage()
+        PdfPage.Width = page.Width
+        PdfPage.Height = page.Height
+        Dim g As XGraphics = XGraphics.FromPdfPage(PdfPage)
+        PrntDessineEnTete(g)
+        If My.Forms.RapportForm.mDetailFrm.ChkImprimerDetail.Checked Then PrntDessineDetail(g)
+        Do While PrntNoGrp < PrntGrpList.Count
+            PrntDessineGroupe(g)
+            If PrntPagePleine Then PrntPageSuivante(g)
+        Loop
+        If My.Forms.RapportForm.mDetailFrm.ChkImprimerCanaux.Checked Then
+            Do While PrntNoCh < PrntChInfosCount
+                PrntDessineCanal(g)
+                If PrntPagePleine Then PrntPageSuivante(g)
+            Loop
+        End If
+        PrntCompterPages = PdfChart.PageCount
+        PdfChart = doc
+        PdfPage = page
+        PrntNextLineYPos = y
+        PrntNoPage = 1
+        PrntNoGrp = 0
+        PrntNoSect = 0
+        PrntNoApp = 0
+        PrntNoCh = 0
+        PrntPagePleine = False
+    End Function
+
+    ''' <summary>A full page: the next page, as OnSavePDF_Execute makes it, with its header.</summary>
+    Private Sub PrntPageSuivante(ByRef Gfx As XGraphics)
+        PrntNouvellePage(Gfx)
+        PrntPagePleine = False
+        If RapportParams.Courant.EnTeteComplet Then
+            PrntDessineEnTete(Gfx)
+        Else
+            PrntDessineEnTeteReduit(Gfx)
+        End If
     End Sub
 
+    ''' <summary>Ends the page with its footer and goes on at the top of a new page of the same size.</summary>
+    Private Sub PrntNouvellePage(ByRef Gfx As XGraphics)
+        Dim f As New XFont("", 8.5, XFontStyle.Regular)
+        Dim szText As String = "" & PrntNoPage & Langues.Courante.Texte(1171, "") & PrntNbTotalPages
+        Gfx.DrawString(szText, f, XBrushes.Black, PrntPageGaucheX + (PrntPageLargeur - Gfx.MeasureString(szText, f).Width) / 2, PrntPageBasY - 2, XStringFormats.TopLeft)
+        Dim p As PdfPage = PdfChart.AddPage()
+        p.Width = PdfPage.Width
+        p.Height = PdfPage.Height
+        PdfPage = p
+        Gfx = XGraphics.FromPdfPage(p)
+        PrntNoPage += 1
+        PrntNextLineYPos = PrntMargeHaut
+        PrntLignesPage = 0
+    End Sub
+
+    ''' <summary>Full header: the header-infos box at the cursor, across the usable width.</summary>
+    Private Sub PrntDessineEnTete(ByRef Gfx As XGraphics)
+        dbl_PosX = PrntPageGaucheX
+        dbl_PosY = PrntNextLineYPos
+        i_WidthZone = PrntLargeurUtile
+        AddHeaderInfos(Gfx)
+        PrntNextLineYPos = dbl_PosY
+        PrntLignesPage = 0
+    End Sub
+
+    ''' <summary>Reduced header of the next pages: the report title and event on one underlined line.</summary>
     Private Sub PrntDessineEnTeteReduit(ByVal Gfx As XGraphics)
+        Dim f As New XFont("Arial", 9.5, XFontStyle.Bold)
+        Dim s As String = ReportConfig.Current.Title
+        If Len(RapportEvent) > 0 Then s = If(Len(s) > 0, s & " - ", "") & RapportEvent
+        Gfx.DrawString(TruncateText(s, Gfx, f, PrntLargeurUtile), f, XBrushes.Black, PrntPageGaucheX, PrntNextLineYPos, XStringFormats.TopLeft)
+        PrntNextLineYPos += 14
+        Gfx.DrawLine(XPens.DarkGray, PrntPageGaucheX, PrntNextLineYPos, PrntPageDroiteX, PrntNextLineYPos)
+        PrntNextLineYPos += 8
+        PrntLignesPage = 0
     End Sub
 
+    ''' <summary>Detail block of page 1: how many groups, sections and devices the report prints.</summary>
     Private Sub PrntDessineDetail(ByVal Gfx As XGraphics)
+        Dim nSect As Integer
+        Dim nApp As Integer
+        For Each g As EzRFGrpData In PrntGrpList
+            For Each s As EzRFSectData In g.mSections
+                If Not s.HorsFonction And s.SectRapportPrintSelect Then
+                    nSect += 1
+                    nApp += s.mAppareils.Count
+                End If
+            Next
+        Next
+        PrntLigne(Gfx, "Groups: " & PrntGrpList.Count & "   Sections: " & nSect & "   Devices: " & nApp, New XFont("Arial", 9.5, XFontStyle.Regular), 0, 13)
+        PrntNextLineYPos += 6
     End Sub
 
+    ''' <summary>
+    ''' Group PrntNoGrp from where it stopped: its title, then its printed sections (in service and
+    ''' selected) from PrntNoSect, each with its devices from PrntNoApp. The titles are repeated at
+    ''' the top of a page the group goes on to. It either ends the group or leaves a full page.
+    ''' </summary>
     Private Sub PrntDessineGroupe(ByVal Gfx As XGraphics)
+        Dim grp As EzRFGrpData = PrntGrpList(PrntNoGrp)
+        Dim sect As EzRFSectData
+        Dim app As EzRFAppData
+        PrntSectList.Clear()
+        PrntSectList.AddRange(grp.mSections.Where(Function(s) Not s.HorsFonction And s.SectRapportPrintSelect))
+        If Not PrntLigne(Gfx, grp.Title, New XFont("Arial", 12, XFontStyle.Bold), 0, 18, 15) Then Exit Sub
+        Do While PrntNoSect < PrntSectList.Count
+            sect = PrntSectList(PrntNoSect)
+            If Not PrntLigne(Gfx, (grp.mSections.IndexOf(sect) + 1) & ". " & sect.Title, New XFont("Arial", 10, XFontStyle.Bold), 12, 15, If(sect.mAppareils.Count > PrntNoApp, 13, 0)) Then Exit Sub
+            PrntAppList.Clear()
+            PrntAppList.AddRange(sect.mAppareils)
+            Do While PrntNoApp < PrntAppList.Count
+                app = PrntAppList(PrntNoApp)
+                If Not PrntLigne(Gfx, app.Title & "   " & app.Fréquence.ToString("0.000"), New XFont("Arial", 9.5, XFontStyle.Regular), 24, 13) Then Exit Sub
+                PrntNoApp += 1
+            Loop
+            PrntNoApp = 0
+            PrntNoSect += 1
+        Loop
+        PrntNextLineYPos += 6
+        PrntNoSect = 0
         PrntNoGrp += 1
     End Sub
 
+    ''' <summary>Channel line PrntNoCh, under a heading before the first channel.</summary>
     Private Sub PrntDessineCanal(ByVal Gfx As XGraphics)
-        PrntNoCh += 1
+        Dim c As CanalTV_Item = PrntCanaux(PrntNoCh)
+        If PrntNoCh = 0 AndAlso Not PrntLigne(Gfx, "TV channels (" & My.Settings.StandardVideo.ToString & ")", New XFont("Arial", 10, XFontStyle.Bold), 0, 15, 13) Then Exit Sub
+        If PrntLigne(Gfx, "Channel " & c.Canal & If(c.Name <> "", "   " & c.Name, ""), New XFont("Arial", 9.5, XFontStyle.Regular), 12, 13) Then PrntNoCh += 1
     End Sub
+
+    ''' <summary>
+    ''' One line of text at the cursor, indented by retrait and cut to the usable width; the cursor
+    ''' goes down by hauteur. A line that does not fit above the footer, with the suite points of
+    ''' the line it heads, is left for the next page (PrntPagePleine, False returned), unless the
+    ''' page holds no line yet.
+    ''' </summary>
+    Private Function PrntLigne(ByVal Gfx As XGraphics, ByVal s As String, ByVal f As XFont, ByVal retrait As Double, ByVal hauteur As Double, Optional ByVal suite As Double = 0) As Boolean
+        If PrntNextLineYPos + hauteur + suite > PrntPageBasY - 4 And PrntLignesPage > 0 Then
+            PrntPagePleine = True
+            Return False
+        End If
+        Gfx.DrawString(TruncateText(s, Gfx, f, CInt(PrntLargeurUtile - retrait)), f, XBrushes.Black, PrntPageGaucheX + retrait, PrntNextLineYPos, XStringFormats.TopLeft)
+        PrntNextLineYPos += hauteur
+        PrntLignesPage += 1
+        Return True
+    End Function
 
 End Class

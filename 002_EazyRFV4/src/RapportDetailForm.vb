@@ -1,6 +1,9 @@
-''' <summary>Detail options of the report dialog: what the report prints besides the groups.</summary>
+''' <summary>
+''' Detail options of the report dialog: what the report prints besides the groups. A control of
+''' the dialog (a form inside it would be locked with the other forms while the dialog is up).
+''' </summary>
 Public Class RapportDetailForm
-    Inherits System.Windows.Forms.Form
+    Inherits System.Windows.Forms.UserControl
 
     Friend WithEvents ChkImprimerDetail As System.Windows.Forms.CheckBox
     Friend WithEvents ChkImprimerCanaux As System.Windows.Forms.CheckBox
@@ -28,6 +31,7 @@ Public Class RapportDetailForm
         '
         'RapportDetailForm
         '
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Inherit
         Me.ClientSize = New System.Drawing.Size(406, 56)
         Me.Controls.Add(Me.ChkImprimerDetail)
         Me.Controls.Add(Me.ChkImprimerCanaux)

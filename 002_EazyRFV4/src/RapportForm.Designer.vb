@@ -145,11 +145,9 @@ Partial Class RapportForm
         '
         'mDetailFrm
         '
-        Me.mDetailFrm.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.mDetailFrm.Location = New System.Drawing.Point(12, 222)
         Me.mDetailFrm.Name = "mDetailFrm"
         Me.mDetailFrm.Size = New System.Drawing.Size(406, 56)
-        Me.mDetailFrm.TopLevel = False
         Me.mDetailFrm.Visible = True
         '
         'SavePdfButton

@@ -19,7 +19,12 @@ Public Class RapportForm
     Private Sub SavePdfButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SavePdfButton.Click
         SaveFileDialog1.InitialDirectory = RapportParams.Courant.DossierPdf
         If SaveFileDialog1.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        RapportParams.Courant.DossierPdf = IO.Path.GetDirectoryName(SaveFileDialog1.FileName)
+        EnregistrerPdf(SaveFileDialog1.FileName)
+    End Sub
+
+    ''' <summary>Saves the report, with the header fields of the dialog, into the file Filename.</summary>
+    Friend Sub EnregistrerPdf(ByVal Filename As String)
+        RapportParams.Courant.DossierPdf = IO.Path.GetDirectoryName(Filename)
         mGlobalForm.RapportVersion = TxtVersion.Text
         mGlobalForm.RapportEvent = TxtEvent.Text
         mGlobalForm.RapportClient = TxtClient.Text
@@ -28,7 +33,7 @@ Public Class RapportForm
         mGlobalForm.RapportContact = TxtContact.Text
         mGlobalForm.RapportTel = TxtTel.Text
         mGlobalForm.RapportEmail = TxtEmail.Text
-        mGlobalForm.OnSavePDF_Execute(SaveFileDialog1.FileName)
+        mGlobalForm.OnSavePDF_Execute(Filename)
     End Sub
 
 End Class
