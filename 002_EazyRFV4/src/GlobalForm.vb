@@ -453,7 +453,7 @@ Partial Public Class GlobalForm
         Dim app As EzRFAppData
         PrntSectList.Clear()
         PrntSectList.AddRange(grp.mSections.Where(Function(s) Not s.HorsFonction And s.SectRapportPrintSelect))
-        If Not PrntLigne(Gfx, grp.Title, New XFont("Arial", 12, XFontStyle.Bold), 0, 18, 15) Then Exit Sub
+        If Not PrntLigne(Gfx, grp.Title, New XFont("Arial", 12, XFontStyle.Bold), 0, 18, 28) Then Exit Sub
         Do While PrntNoSect < PrntSectList.Count
             sect = PrntSectList(PrntNoSect)
             If Not PrntLigne(Gfx, (grp.mSections.IndexOf(sect) + 1) & ". " & sect.Title, New XFont("Arial", 10, XFontStyle.Bold), 12, 15, If(sect.mAppareils.Count > PrntNoApp, 13, 0)) Then Exit Sub
@@ -482,7 +482,7 @@ Partial Public Class GlobalForm
     ''' <summary>
     ''' One line of text at the cursor, indented by retrait and cut to the usable width; the cursor
     ''' goes down by hauteur. A line that does not fit above the footer, with the suite points of
-    ''' the line it heads, is left for the next page (PrntPagePleine, False returned), unless the
+    ''' the lines it heads, is left for the next page (PrntPagePleine, False returned), unless the
     ''' page holds no line yet.
     ''' </summary>
     Private Function PrntLigne(ByVal Gfx As XGraphics, ByVal s As String, ByVal f As XFont, ByVal retrait As Double, ByVal hauteur As Double, Optional ByVal suite As Double = 0) As Boolean
