@@ -501,10 +501,10 @@ Partial Public Class GlobalForm
         Dim k As Integer = UndoIndexPos + 1
         mEazyRFDoc.UndoMenuItem.Enabled = UndoIndexPos >= 0
         mEazyRFDoc.UndoMenuItem.Text = EazyRFDoc.UndoTexte
-        If UndoIndexPos >= 0 Then mEazyRFDoc.UndoMenuItem.Text &= " " & Langues.Courante.Texte(UndoDataList(UndoIndexPos).Command, "")
+        If UndoIndexPos >= 0 Then mEazyRFDoc.UndoMenuItem.Text = (EazyRFDoc.UndoTexte & " " & Langues.Courante.Texte(UndoDataList(UndoIndexPos).Command, "")).TrimEnd()
         mEazyRFDoc.RedoMenuItem.Enabled = k < UndoDataList.Count
         mEazyRFDoc.RedoMenuItem.Text = EazyRFDoc.RedoTexte
-        If k < UndoDataList.Count Then mEazyRFDoc.RedoMenuItem.Text &= " " & Langues.Courante.Texte(UndoDataList(k).Command, "")
+        If k < UndoDataList.Count Then mEazyRFDoc.RedoMenuItem.Text = (EazyRFDoc.RedoTexte & " " & Langues.Courante.Texte(UndoDataList(k).Command, "")).TrimEnd()
     End Sub
 
 End Class

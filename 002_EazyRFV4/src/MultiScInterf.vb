@@ -13,6 +13,7 @@ Public MustInherit Class MultiScInterfGrille
         Me.Grid = New System.Windows.Forms.DataGridView()
         Me.Grid.AllowUserToAddRows = False
         Me.Grid.AllowUserToDeleteRows = False
+        Me.Grid.BackgroundColor = System.Drawing.Color.White
         Me.Grid.ColumnHeadersVisible = False
         Me.Grid.Columns.Add(New System.Windows.Forms.DataGridViewCheckBoxColumn() With {.Name = "Selected", .Width = 24})
         Me.Grid.Columns.Add(New System.Windows.Forms.DataGridViewTextBoxColumn() With {.Name = "Title", .AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.Fill, .ReadOnly = True})

@@ -414,7 +414,7 @@ Partial Public Class MultiScenesForm
         mMaj = True
         SectionsListBox.Items.Clear()
         For Each s As EzRFSectData In SectionsAccessibles
-            SectionsListBox.Items.Add((s.mAppareils.Count).ToString & " - " & s.Title)
+            SectionsListBox.Items.Add((mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections.IndexOf(s) + 1).ToString & " " & s.Title)
         Next
         Dim g As GlobalForm.GroupeBand = mGlobalForm.mCurrentGroup
         If g IsNot Nothing AndAlso g.mCurrentSection IsNot Nothing Then
