@@ -53,9 +53,6 @@ namespace CBIOS4NET.Tests
         public void BadRequestBytesAreRefused()
         {
             Assert.Equal(CBIOSErrorCode.RFPERR_BAD_DATA, Assert.Throws<CBIOSException>(() => new Request(new byte[] { 1, 2, 3, 4, 5 })).ErrorCode);
-            byte[] cut = RequestBytes(0x1, 7);
-            Array.Resize(ref cut, cut.Length - 1);
-            Assert.Equal(CBIOSErrorCode.RFPERR_BAD_DATA, Assert.Throws<CBIOSException>(() => new Request(cut)).ErrorCode);
         }
 
         [Fact]

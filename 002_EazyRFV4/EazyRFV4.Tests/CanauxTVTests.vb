@@ -1,6 +1,3 @@
-Imports EazyRF_V4
-Imports RegisControlLibrary
-
 Public Class CanauxTVTests
     Implements IDisposable
 
@@ -26,8 +23,8 @@ Public Class CanauxTVTests
         Return f
     End Function
 
-    Private Shared Function Bouton(ByVal Panneau As Control, ByVal Nom As String) As GradientButton
-        Return CType(Panneau.Controls(Nom), GradientButton)
+    Private Shared Function Bouton(ByVal Panneau As Control, ByVal Nom As String) As RegisControlLibrary.GradientButton
+        Return CType(Panneau.Controls(Nom), RegisControlLibrary.GradientButton)
     End Function
 
     <Fact>

@@ -1,6 +1,3 @@
-Imports EazyRF_V4
-Imports RegisControlLibrary
-
 Public Class ChTVFormTests
 
     Private Shared Function Ouvrir(ByVal Standard As StandardVideo, ByVal Local As Boolean, Optional ByVal g As GlobalForm = Nothing) As ChTVForm
@@ -14,7 +11,7 @@ Public Class ChTVFormTests
         Return f
     End Function
 
-    Private Shared Function Tick(ByVal b As GradientButton) As Boolean
+    Private Shared Function Tick(ByVal b As RegisControlLibrary.GradientButton) As Boolean
         Return b.mImagesList(0).ImageDsp
     End Function
 
@@ -42,7 +39,7 @@ Public Class ChTVFormTests
         Assert.False(f.CanauxTVNTSCButtonsPan.Visible)
         Assert.Equal("PAL I", f.StandardVideoLbl.Text)
         Dim Panneaux() As Panel = {f.CanauxTVNTSCButtonsPan, f.CanauxTVPALBGButtonsPan, f.CanauxTVPALIButtonsPan, f.CanauxTVSECAMLButtonsPan}
-        Dim Boutons() As TextButton = {f.Btn_NTSC, f.Btn_PALBG, f.Btn_PALI, f.Btn_SECAML}
+        Dim Boutons() As RegisControlLibrary.TextButton = {f.Btn_NTSC, f.Btn_PALBG, f.Btn_PALI, f.Btn_SECAML}
         For i As Integer = 0 To 3
             Boutons(i).PerformClick()
             Assert.Equal(CType(i, StandardVideo), f.CurrentStandardVideo)
@@ -172,6 +169,7 @@ Public Class ChTVFormTests
         Assert.Equal(1, f.CanauxTVSECAMLChkBox(21).mState.Value)
         Assert.False(f.Chk_DuplexGapSECAML.Checked Or f.CurrentDuplexGapSECAML)
         Assert.Equal("L21", f.mGlobalForm.mCanauxTV_SECAML_ListLocal(21).TooltipText)
+        IO.File.Delete(Chemin)
 
         ' Without the settings row the duplex gap is on, in the box and in the value.
         Chemin = Fichier(64, Sub(r, i) r("Uplink") = False)

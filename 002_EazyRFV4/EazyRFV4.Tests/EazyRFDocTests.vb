@@ -1,5 +1,3 @@
-Imports EazyRF_V4
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 Public Module Pompe

@@ -1,5 +1,3 @@
-Imports EazyRF_V4
-
 Public Class EazyRFdsTests
 
     <Fact>

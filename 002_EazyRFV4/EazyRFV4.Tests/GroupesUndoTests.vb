@@ -1,5 +1,3 @@
-Imports EazyRF_V4
-
 Public Class GroupesUndoTests
 
     Private Function NouveauDoc(ByVal nbGroupes As Integer) As EazyRFDoc
@@ -56,6 +54,7 @@ Public Class GroupesUndoTests
         Assert.Equal("2", gf.mCurrentGroup.TitleLabel.Text)
         Assert.Equal("2", gf.mCurrentGroup.GroupeGradientButton.Text)
         Assert.Equal(1, gf.mCurrentGroup.mEzRFGrpData.NbSectPerm)
+        Assert.Equal(0, ms.SectionsListBox.SelectedIndex)
         Assert.Equal(doc.UndoMenuItem.Enabled, ms.UndoButton.Enabled)
         Assert.Equal(doc.RedoMenuItem.Text, ms.RedoButton.ToolTipText)
         Assert.True(ms.RedoButton.Enabled)

@@ -1,9 +1,7 @@
-Imports EazyRF_V4
-
 Public Class RapportPdfTests
     Implements IDisposable
 
-    Private ReadOnly Fichier As String = IO.Path.Combine(IO.Path.GetTempPath(), "RapportPdfTests.pdf")
+    Private ReadOnly Fichier As String = IO.Path.Combine(IO.Path.GetTempPath(), "RapportPdfTests" & Process.GetCurrentProcess().Id & ".pdf")
     Private ReadOnly Doc As New EazyRFDoc
 
     Public Sub New()
@@ -18,6 +16,7 @@ Public Class RapportPdfTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Langues.Courante.Textes.Clear()
         Doc.Dispose()
+        IO.File.Delete(Fichier)
     End Sub
 
     ''' <summary>Groups added by the document's command, each with its section and nbApp devices.</summary>
@@ -69,6 +68,9 @@ Public Class RapportPdfTests
     <Fact>
     Public Sub SaveAsPdfPrintsTheHeaderTheGroupsInServiceAndTheFooter()
         Groupes(3, 2)(2).HorsFonction = True
+        IO.File.Delete(Fichier)
+        Doc.FichiersPdfMenuItem.PerformClick()
+        Dim liste As FichiersPdfForm = Ouverte(Of FichiersPdfForm)()
         Dim texte As String = Rapport(Sub(r)
                                           Options(r, False, False)
                                           r.TxtClient.Text = "ACME Events"
@@ -82,6 +84,9 @@ Public Class RapportPdfTests
         Assert.DoesNotContain("Groups:", texte)
         ' Print only: the permissions hold in a protected file.
         Assert.Contains("/Encrypt", IO.File.ReadAllText(Fichier))
+        ' The open list of PDF files shows the new file.
+        Assert.Contains(IO.Path.GetFileName(Fichier), liste.FichiersListBox.Items.Cast(Of String)())
+        liste.Dispose()
     End Sub
 
     <Fact>

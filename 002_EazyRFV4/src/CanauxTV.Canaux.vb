@@ -1,5 +1,3 @@
-Imports RegisControlLibrary
-
 Partial Public Class CanauxTV
     Inherits System.Windows.Forms.Form
 
@@ -14,9 +12,9 @@ Partial Public Class CanauxTV
 
     ''' <summary>Every channel button starts unticked, its image 0 being the tick.</summary>
     Private Sub InitialiserBoutonsCanaux()
-        For Each Bouton As GradientButton In BoutonsCanaux()
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux()
             Bouton.mImagesList(0).ImageX = My.Resources.Ok
-            Bouton.mImagesList(0).ImagePos = GeneralButton.ImgPosition.CenterEnable
+            Bouton.mImagesList(0).ImagePos = RegisControlLibrary.GeneralButton.ImgPosition.CenterEnable
             Bouton.mImagesList(0).ImageAllwaysEnabled = True
             Bouton.mImagesList(0).ImageDsp = False
         Next
@@ -41,7 +39,7 @@ Partial Public Class CanauxTV
         Dim n As Integer = 0
         While n + 2 < Lignes.Length AndAlso IsNumeric(Lignes(n))
             Dim Canal As Integer = CInt(Lignes(n))
-            For Each Bouton As GradientButton In BoutonsCanaux(Panneau)
+            For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(Panneau)
                 If Bouton.Tag = Canal Then
                     Bouton.mImagesList(0).ImageDsp = CBool(Lignes(n + 1))
                     Bouton.Value = Lignes(n + 2)
@@ -62,19 +60,19 @@ Partial Public Class CanauxTV
 
     ''' <summary>Each channel button shows its number, and its name as tooltip.</summary>
     Private Sub InitialiserTexteBoutons()
-        For Each Bouton As GradientButton In BoutonsCanaux()
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux()
             Bouton.LabelStr1 = CStr(Bouton.Tag)
         Next
-        For Each Bouton As GradientButton In BoutonsCanaux(PanelCanauxNTSC)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(PanelCanauxNTSC)
             ToolTip1.SetToolTip(Bouton, NomCanalNTSC(Bouton.Tag))
         Next
-        For Each Bouton As GradientButton In BoutonsCanaux(PanelCanauxPALBG)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(PanelCanauxPALBG)
             ToolTip1.SetToolTip(Bouton, NomCanalPALBG(Bouton.Tag))
         Next
-        For Each Bouton As GradientButton In BoutonsCanaux(PanelCanauxPALI)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(PanelCanauxPALI)
             ToolTip1.SetToolTip(Bouton, NomCanalPALI(Bouton.Tag))
         Next
-        For Each Bouton As GradientButton In BoutonsCanaux(PanelCanauxSECAML)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(PanelCanauxSECAML)
             ToolTip1.SetToolTip(Bouton, NomCanalSECAML(Bouton.Tag))
         Next
     End Sub
@@ -97,7 +95,7 @@ Partial Public Class CanauxTV
     End Sub
 
     Private Sub AfficherCanaux(ByVal Panneau As Control, ByVal PremierBloque As Integer, ByVal DernierBloque As Integer, ByVal Bloquer As Boolean)
-        For Each Bouton As GradientButton In BoutonsCanaux(Panneau)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(Panneau)
             Bouton.Enabled = Not (Bloquer And Bouton.Tag >= PremierBloque And Bouton.Tag <= DernierBloque)
             Bouton.Invalidate()
         Next
@@ -116,22 +114,22 @@ Partial Public Class CanauxTV
     End Sub
 
     Private Sub LireSelection(Of T As CanalTV_Item)(ByVal Panneau As Control, ByVal Liste As List(Of T))
-        For Each Bouton As GradientButton In BoutonsCanaux(Panneau)
+        For Each Bouton As RegisControlLibrary.GradientButton In BoutonsCanaux(Panneau)
             If Bouton.Tag - 2 < Liste.Count Then Liste(Bouton.Tag - 2).Selected = Bouton.mImagesList(0).ImageDsp
         Next
     End Sub
 
     ''' <summary>The channel buttons of one channel panel, or of all four.</summary>
-    Private Function BoutonsCanaux(Optional ByVal Panneau As Control = Nothing) As List(Of GradientButton)
-        Dim Boutons As New List(Of GradientButton)
+    Private Function BoutonsCanaux(Optional ByVal Panneau As Control = Nothing) As List(Of RegisControlLibrary.GradientButton)
+        Dim Boutons As New List(Of RegisControlLibrary.GradientButton)
         For Each p As Control In If(Panneau Is Nothing, New Control() {PanelCanauxNTSC, PanelCanauxPALBG, PanelCanauxPALI, PanelCanauxSECAML}, New Control() {Panneau})
-            Boutons.AddRange(p.Controls.OfType(Of GradientButton)())
+            Boutons.AddRange(p.Controls.OfType(Of RegisControlLibrary.GradientButton)())
         Next
         Return Boutons
     End Function
 
     ''' <summary>The boxes give the options they stand for, once the page is loaded.</summary>
-    Private Sub CheckOptions_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBloquerNTSC.CheckedChanged, CheckBloquerPALBG.CheckedChanged, CheckBloquerPALI.CheckedChanged, CheckBloquerSECAML.CheckedChanged, CheckDuplexGapSECAML.CheckedChanged, CheckDuplexGap10MHzSECAML.CheckedChanged, CheckBloquerSECAML700.CheckedChanged, CheckDuplexGapSECAML700.CheckedChanged
+    Private Sub CheckOptions_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles CheckBloquerNTSC.CheckedChanged, CheckBloquerPALBG.CheckedChanged, CheckBloquerPALI.CheckedChanged, CheckBloquerSECAML.CheckedChanged, CheckDuplexGapSECAML.CheckedChanged, CheckDuplexGap10MHzSECAML.CheckedChanged
         If FlagInit = 0 Then Exit Sub
         CurrentBloquerCanauxNTSC = CheckBloquerNTSC.Checked
         CurrentBloquerCanauxPALBG = CheckBloquerPALBG.Checked
@@ -139,11 +137,6 @@ Partial Public Class CanauxTV
         CurrentBloquerCanauxSECAML = CheckBloquerSECAML.Checked
         CurrentDuplexGapSECAML = CheckDuplexGapSECAML.Checked
         CurrentDuplexGap10MHzSECAML = CheckDuplexGap10MHzSECAML.Checked
-        If SECAML700Actif Then
-            CurrentBloquerCanauxSECAML700 = CheckBloquerSECAML700.Checked
-            CurrentDuplexGapSECAML700 = CheckDuplexGapSECAML700.Checked
-            CheckDuplexGapSECAML700.Enabled = CurrentBloquerCanauxSECAML700
-        End If
         CheckDuplexGapSECAML.Enabled = CurrentBloquerCanauxSECAML
         CheckDuplexGap10MHzSECAML.Enabled = CurrentBloquerCanauxSECAML And CurrentDuplexGapSECAML
         CanauxChange = CanauxChange + 1

@@ -1,5 +1,3 @@
-Imports RegisControlLibrary
-
 Partial Public Class ChTVForm
     Inherits System.Windows.Forms.Form
 
@@ -24,14 +22,14 @@ Partial Public Class ChTVForm
 #Region "Affichage NTSC"
     Private Sub AfficherCanauxTV_NTSC()
         Dim i As Integer
-        Dim GroupBtn As GradientButton
+        Dim GroupBtn As RegisControlLibrary.GradientButton
         Dim CurrentCanalTV As CanalTV_NTSC_Item
 
         'Remise à 0 de tous les canaux
-        For Each GroupBtn In CanauxTVNTSCButtonsPan.Controls.OfType(Of GradientButton)()
-            GroupBtn.mImagesList.Add(New ImageDefinition)
+        For Each GroupBtn In CanauxTVNTSCButtonsPan.Controls.OfType(Of RegisControlLibrary.GradientButton)()
+            GroupBtn.mImagesList.Add(New RegisControlLibrary.ImageDefinition)
             GroupBtn.mImagesList(0).ImageX = My.Resources.CE_Box_Checked_Black
-            GroupBtn.mImagesList(0).ImagePos = GeneralButton.ImgPosition.CenterEnable
+            GroupBtn.mImagesList(0).ImagePos = RegisControlLibrary.GeneralButton.ImgPosition.CenterEnable
             GroupBtn.mImagesList(0).ImageAllwaysEnabled = True
             GroupBtn.mImagesList(0).ImageDsp = False
             If Not CBool(GroupBtn.Tag) Then GroupBtn.Tag = 0
@@ -142,7 +140,7 @@ Partial Public Class ChTVForm
         AfficherNomsCanaux(CanauxTVSECAMLChkBox, mGlobalForm.mCanauxTV_SECAML_ListLocal)
     End Sub
 
-    Private Sub AfficherNomsCanaux(Of T As CanalTV_Item)(ByVal Boutons() As GradientButton, ByVal Liste As List(Of T))
+    Private Sub AfficherNomsCanaux(Of T As CanalTV_Item)(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal Liste As List(Of T))
         For i As Integer = 0 To Liste.Count - 1
             If Boutons(i) IsNot Nothing Then
                 ToolTip1.SetToolTip(Boutons(i), Liste(i).TooltipText)
@@ -156,7 +154,7 @@ Partial Public Class ChTVForm
     End Sub
 
     ''' <summary>Text colour in every state of the button.</summary>
-    Private Sub UpdateGlobalFontColor(ByVal Bouton As GradientButton, ByVal Couleur As Color)
+    Private Sub UpdateGlobalFontColor(ByVal Bouton As RegisControlLibrary.GradientButton, ByVal Couleur As Color)
         Bouton.TextColor = Couleur
         Bouton.TextColorPressed = Couleur
         Bouton.TextImageColor = Couleur
@@ -164,7 +162,7 @@ Partial Public Class ChTVForm
     End Sub
 
     ''' <summary>Background gradient in every state of the button.</summary>
-    Private Sub UpdateGlobalBackColor(ByVal Bouton As GradientButton, ByVal Couleur As Color)
+    Private Sub UpdateGlobalBackColor(ByVal Bouton As RegisControlLibrary.GradientButton, ByVal Couleur As Color)
         Bouton.GradientStartColor = Couleur
         Bouton.GradientEndColor = Couleur
         Bouton.HoverStartColor = Couleur
@@ -184,7 +182,7 @@ Partial Public Class ChTVForm
     End Sub
 
     ''' <summary>As UpdateNbCanauxLocaux_PALBG, for channels 21 and up (the first 19 are never local).</summary>
-    Private Sub CompterCanauxLocaux(ByVal Boutons() As GradientButton, ByVal NbLocaux As Integer, ByVal Norme As String)
+    Private Sub CompterCanauxLocaux(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal NbLocaux As Integer, ByVal Norme As String)
         Dim NbSel As Integer = 0
         Dim NbAutres As Integer = 0
         Dim NbTag1 As Integer = 0
@@ -192,7 +190,7 @@ Partial Public Class ChTVForm
         InfosOptions.Text = Str(NbLocaux) & Langues.Courante.Texte(1712, "")
 
         If (VerrouChkBox.Checked = False) Then
-            For Each Bouton As GradientButton In Boutons
+            For Each Bouton As RegisControlLibrary.GradientButton In Boutons
                 If Bouton IsNot Nothing AndAlso Bouton.mImagesList(0).ImageDsp Then
                     NbSel = NbSel + 1
                     If IsNothing(Bouton.Tag) OrElse Bouton.Tag = 1 Then
@@ -251,7 +249,7 @@ Partial Public Class ChTVForm
         Close()
     End Sub
 
-    Private Sub LireSelection(Of T As CanalTV_Item)(ByVal Boutons() As GradientButton, ByVal Liste As List(Of T), ByVal Actifs As List(Of T))
+    Private Sub LireSelection(Of T As CanalTV_Item)(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal Liste As List(Of T), ByVal Actifs As List(Of T))
         Actifs.Clear()
         For i As Integer = 0 To Liste.Count - 1
             Liste(i).Selected = Boutons(i).mImagesList(0).ImageDsp

@@ -6,18 +6,14 @@ Public Class DelayStartSub
 
     Public Delegate Sub StartSub()
 
-    Private Shared ReadOnly EnAttente As New List(Of Timer)
-
     Public Shared Sub Start(ByVal S As StartSub, ByVal Delai As Double)
         Dim t As New Timer
         t.Interval = CInt(Math.Max(1, Delai))
         AddHandler t.Tick, Sub(sender As Object, e As EventArgs)
                                t.Stop()
-                               EnAttente.Remove(t)
                                t.Dispose()
                                S()
                            End Sub
-        EnAttente.Add(t)
         t.Start()
     End Sub
 

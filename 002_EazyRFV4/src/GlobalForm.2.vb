@@ -82,7 +82,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportVersion, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportVersion, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -95,7 +95,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportEvent, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportEvent, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -108,7 +108,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportClient, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportClient, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -121,7 +121,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportVille, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportVille, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -134,7 +134,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportDate, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportDate, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -147,7 +147,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportContact, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportContact, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -160,7 +160,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportTel, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportTel, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine
@@ -173,7 +173,7 @@ Partial Public Class GlobalForm
                     mySizeSousTitre = e.MeasureString(strInfos, myFontLabel)
                     e.DrawString(strInfos, myFontLabel, XBrushes.Black, dbl_PosX + i_WidthLabel - mySizeSousTitre.Width - 5, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLabel)
                 End If
-                strInfos = TruncateText(RapportEmail, e, myFontLabel, i_WidthValue - 5)
+                strInfos = TruncateText(RapportEmail, e, myFontValue, i_WidthValue - 5)
                 mySizeSousTitre = e.MeasureString(strInfos, myFontValue)
                 e.DrawString(strInfos, myFontValue, XBrushes.Black, dbl_PosX + i_WidthLabel + 0, dbl_PosY + (dbl_HeightLine - mySizeSousTitre.Height) / 2 - 1, myAlignLeft)
                 dbl_PosY += dbl_HeightLine

@@ -64,19 +64,6 @@ Partial Public Class InterférencesForm
         InfoZoneTexte.DrawZoneTexte(e.Graphics, InfoPanel.ClientRectangle)
     End Sub
 
-    ''' <summary>Shows the devices of the current group and of its current section.</summary>
-    Private Sub InterférencesForm_Activated(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Activated
-        mIMGrpAppFrm.Liste.Items.Clear()
-        mIMAppVarFrm.Liste.Items.Clear()
-        If mGlobalForm Is Nothing OrElse mGlobalForm.mCurrentGroup Is Nothing Then Exit Sub
-        For Each s As EzRFSectData In mGlobalForm.mCurrentGroup.mEzRFGrpData.mSections
-            For Each a As EzRFAppData In s.mAppareils
-                mIMGrpAppFrm.Liste.Items.Add(a.Title)
-                If mGlobalForm.mCurrentGroup.mCurrentSection IsNot Nothing AndAlso s Is mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData Then mIMAppVarFrm.Liste.Items.Add(a.Title)
-            Next
-        Next
-    End Sub
-
     ''' <summary>Closing hides the window; the global view keeps it.</summary>
     Private Sub InterférencesForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then

@@ -273,8 +273,6 @@ Partial Public Class MultiScenesForm
 
     Private Sub MultiScenesForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         SelectJour = mGlobalForm.MscJourDépart
-        mSelectGrp = mGlobalForm.mCurrentGroup
-        SetAllSectionsAccessibilityForCurrentDay()
         MajDepuisDocument()
     End Sub
 
@@ -285,7 +283,6 @@ Partial Public Class MultiScenesForm
         UndoButton.ToolTipText = mEazyRFDoc.UndoMenuItem.Text
         RedoButton.Enabled = mEazyRFDoc.RedoMenuItem.Enabled
         RedoButton.ToolTipText = mEazyRFDoc.RedoMenuItem.Text
-        SetAllSectionsAccessibilityForCurrentDay()
         LireFréquences()
         GenerateDocAutoInterférences()
         mScenesInterfFileFrm.RefreshList()
@@ -411,6 +408,7 @@ Partial Public Class MultiScenesForm
     End Sub
 
     Private Sub DelayedUpdateSections()
+        SetAllSectionsAccessibilityForCurrentDay()
         mMaj = True
         SectionsListBox.Items.Clear()
         For Each s As EzRFSectData In SectionsAccessibles

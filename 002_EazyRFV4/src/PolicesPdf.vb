@@ -1,5 +1,3 @@
-Imports PdfSharp.Fonts
-
 ''' <summary>
 ''' Fonts of the PDF report under Mono, where PDFsharp reads no font through GDI: every family
 ''' is drawn with DejaVu Sans (regular or bold) from /usr/share/fonts/truetype/dejavu.

@@ -127,17 +127,6 @@ Namespace RegisControlLibrary
         Public Property ImageMarginV As Integer
     End Class
 
-    ''' <summary>Tells which entry of mImagesList was clicked.</summary>
-    Public Class ImageClickedEventArgs
-        Inherits EventArgs
-
-        Public ReadOnly Property ImageIndex As Integer
-
-        Public Sub New(index As Integer)
-            ImageIndex = index
-        End Sub
-    End Class
-
     ''' <summary>State of a button: a locked button keeps Value when the channels are loaded.</summary>
     Public Class StateDefinition
         Public Property Locked As Boolean

@@ -14,7 +14,7 @@ Namespace RegisControlLibrary
         ''' <summary>The value the caller keeps with the button; Nothing when none was given.</summary>
         Public Value As Object
 
-        Public Event ImageClicked(sender As Object, e As ImageClickedEventArgs)
+        Public Event ImageClicked(sender As Object, e As EventArgs)
 
         Private mStart As Color = Color.White
         Private mEnd As Color = Color.FromArgb(225, 225, 230)
@@ -113,7 +113,7 @@ Namespace RegisControlLibrary
             If e.Button <> MouseButtons.Left Then Return
             For i As Integer = rects.Length - 1 To 0 Step -1
                 If rects(i).Contains(e.Location) Then
-                    RaiseEvent ImageClicked(Me, New ImageClickedEventArgs(i))
+                    RaiseEvent ImageClicked(Me, EventArgs.Empty)
                     Exit For
                 End If
             Next

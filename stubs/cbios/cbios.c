@@ -98,7 +98,7 @@ uint32_t TEOS_DoDeleteReference(uint32_t handle)
     nrefs--;
     return 0;
 }
-uint32_t TEOS_DoClearReferences(void) { nrefs = 0; return 0; }
+uint32_t TEOS_DoClearReferences(void) { free(refs); refs = NULL; nrefs = 0; return 0; }
 uint32_t TEOS_DoSetName(uint32_t handle, const char *name)
 {
     reference_t *r = find_ref(handle);
@@ -225,7 +225,7 @@ uint32_t RFP_MakeRequest(uint32_t box_name, uint32_t developer_id, uint32_t mask
     return finish(&o, size);
 }
 
-typedef struct request { struct request *next; req_info_t info; uint32_t nparams; uint8_t *data; } request_t;
+typedef struct request { struct request *next; } request_t;
 static request_t *requests; /* live handles, so that a bad or second free is refused */
 static pthread_mutex_t requests_lock = PTHREAD_MUTEX_INITIALIZER;
 
@@ -254,7 +254,6 @@ uint32_t RFP_RequestLoad(const uint8_t *data, uint32_t len, const uint8_t *rsa_p
     if ((ri.mask & REQUEST_PROJ_ID) && !get32(&p, end, &ri.project_id)) return RFPERR_BAD_DATA;
     if ((ri.mask & REQUEST_PARAM) && !get32(&p, end, &ri.user_parameter)) return RFPERR_BAD_DATA;
     if (!get32(&p, end, &n)) return RFPERR_BAD_DATA;
-    const uint8_t *first = p;
     for (uint32_t i = 0; i < n; i++) {
         if (end - p < 16) return RFPERR_BAD_DATA;
         p += 16;
@@ -264,11 +263,6 @@ uint32_t RFP_RequestLoad(const uint8_t *data, uint32_t len, const uint8_t *rsa_p
     if (p != end) return RFPERR_BAD_DATA;
     request_t *r = malloc(sizeof *r);
     if (!r) return CBIOSERR_NO_MEMORY;
-    r->info = ri;
-    r->nparams = n;
-    r->data = malloc(p - first + 1);
-    if (!r->data) { free(r); return CBIOSERR_NO_MEMORY; }
-    memcpy(r->data, first, p - first);
     pthread_mutex_lock(&requests_lock);
     r->next = requests;
     requests = r;
@@ -291,7 +285,6 @@ uint32_t RFP_RequestFree(void *handle)
     }
     pthread_mutex_unlock(&requests_lock);
     if (!r) return RFPERR_INVALID_ARG;
-    free(r->data);
     free(r);
     return 0;
 }

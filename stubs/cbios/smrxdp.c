@@ -29,7 +29,6 @@ typedef struct {
     uint32_t handle, pid;
     int suspended;
     char file[4096];
-    uint8_t key[32];
 } filter_t;
 
 static filter_t filters[MAX_FILTERS];
@@ -64,7 +63,6 @@ uint32_t SMRX_DP_StartFiltering(uint32_t pid, const char *file, const char *sign
         free_slot->pid = pid;
         free_slot->suspended = 0;
         strcpy(free_slot->file, file);
-        memcpy(free_slot->key, key->key_value, 32);
         *handle = free_slot->handle;
     }
     pthread_mutex_unlock(&lock);

@@ -40,7 +40,7 @@ namespace CBIOS4NET
 			// context, so all native calls for this box run on one thread.
 			ThreadContext tc = new ThreadContext();
 
-			OpenCore(tc, 0);
+			try { OpenCore(tc, 0); } catch { tc.Dispose(); throw; }
 
 			return CryptoboxManager.CreateOpenedBoxInstance(tc, (uint)Index, 0);
 		}
@@ -57,7 +57,7 @@ namespace CBIOS4NET
 		{
 			ThreadContext tc = new ThreadContext();
 
-			OpenCore(tc, wAppID);
+			try { OpenCore(tc, wAppID); } catch { tc.Dispose(); throw; }
 
 			return CryptoboxManager.CreateOpenedBoxInstance(tc, (uint)Index, wAppID);
 		}

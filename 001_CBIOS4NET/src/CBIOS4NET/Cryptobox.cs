@@ -142,7 +142,7 @@ namespace CBIOS4NET
 		/// <summary>
 		/// ASCII bytes of a password; a longer one than the box takes raises CBIOS4NETERR_TO_LONG_PASSWORD.
 		/// </summary>
-		static byte[] PasswordBytes(string password)
+		internal static byte[] PasswordBytes(string password)
 		{
 			if (password == null)
 				return null;

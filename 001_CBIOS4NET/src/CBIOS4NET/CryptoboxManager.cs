@@ -203,6 +203,7 @@ namespace CBIOS4NET
             catch
             {
                 NativeMethods.CBIOS_Close();
+                NativeMethods.CBIOS_Disconnect();
                 NativeMethods.CBIOS_Finish();
                 throw;
             }

@@ -315,9 +315,7 @@ namespace CBIOS4NET.RFP
                     tc.Dispose();
                 }
             }
-            if (UPW != null && UPW.Length > Helper.MaxPasswordLength)
-                throw new CBIOSException((int)CBIOSErrorCode.CBIOS4NETERR_TO_LONG_PASSWORD);
-            byte[] upw = UPW == null ? null : System.Text.Encoding.ASCII.GetBytes(UPW);
+            byte[] upw = Cryptobox.PasswordBytes(UPW);
             uint boxName = (uint)box.BoxName;
             uint developerId = (uint)box.DeveloperID;
             // Only the parameters that are set can be used.
