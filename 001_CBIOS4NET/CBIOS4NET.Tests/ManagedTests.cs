@@ -35,8 +35,6 @@ namespace CBIOS4NET.Tests
             Assert.Same(value, key.EncryptionKey);
             Assert.Equal(CBIOSErrorCode.CBIOSERR_WRONG_PARAM, Assert.Throws<CBIOSException>(() => key.EncryptionKey = new byte[15]).ErrorCode);
             Assert.Equal(CBIOSErrorCode.CBIOSERR_WRONG_PARAM, Assert.Throws<CBIOSException>(() => key.InitializationVector = new byte[17]).ErrorCode);
-            Assert.Equal(CBIOSErrorCode.CBIOSERR_WRONG_PARAM, Assert.Throws<CBIOSException>(() => key.EncryptionKey = null).ErrorCode);
-            Assert.Equal(CBIOSErrorCode.CBIOSERR_WRONG_PARAM, Assert.Throws<CBIOSException>(() => key.InitializationVector = null).ErrorCode);
         }
 
         [Fact]

@@ -66,6 +66,16 @@ Public Class CanauxTVTests
         Assert.True(Bouton(p.PanelCanauxSECAML, "CH30GrdBtnSecamL").mImagesList(0).ImageDsp)
         Assert.False(Bouton(p.PanelCanauxSECAML, "CH31GrdBtnSecamL").mImagesList(0).ImageDsp)
         f.Close()
+
+        ' At the next start the saved ticks are the channels' selection, in the TV channels window too.
+        GlobalVariables.CanauxSECAML(28).Selected = False
+        Dim doc As New EazyRFDoc
+        Assert.True(GlobalVariables.CanauxSECAML(28).Selected)
+        doc.ChTVMenuItem.PerformClick()
+        Dim tv As ChTVForm = Ouverte(Of ChTVForm)()
+        Assert.True(tv.CanauxTVSECAMLChkBox(28).mImagesList(0).ImageDsp)
+        tv.Dispose()
+        doc.Dispose()
     End Sub
 
     <Fact>

@@ -153,12 +153,16 @@ Public Class ChTVFormTests
     End Sub
 
     <Fact>
-    Public Sub SecamLFileSkipsFirstRowsKeepsLockedStatesAndSetsDuplexGap()
-        Dim f As ChTVForm = Ouvrir(StandardVideo.SECAML, True)
+    Public Sub SecamLFileSkipsFirstRowsKeepsLockedStatesAndSetsBlockAndDuplexGap()
+        ' Opened with the block on; the file's settings row turns it off.
+        Dim g As New GlobalForm
+        g.mBloquerCanauxSECAML = True
+        Dim f As ChTVForm = Ouvrir(StandardVideo.SECAML, True, g)
+        Assert.False(f.CanauxTVSECAMLChkBox(48).Enabled)
         f.CanauxTVSECAMLChkBox(20).mState.Locked = True
         f.CanauxTVSECAMLChkBox(20).mState.Value = 7
         Dim Chemin As String = Fichier(65, Sub(r, i)
-                                               r("Uplink") = (i = 5 Or i = 20 Or i = 21)
+                                               r("Uplink") = (i = 5 Or i = 20 Or i = 21 Or i = 48)
                                                r("Disabled") = 0
                                                r("Description") = "L" & i
                                            End Sub)
@@ -167,6 +171,8 @@ Public Class ChTVFormTests
         Assert.True(Tick(f.CanauxTVSECAMLChkBox(20)) And Tick(f.CanauxTVSECAMLChkBox(21)))
         Assert.Equal(7, f.CanauxTVSECAMLChkBox(20).mState.Value)
         Assert.Equal(1, f.CanauxTVSECAMLChkBox(21).mState.Value)
+        Assert.False(f.Chk_BloquerCanauxSECAML.Checked)
+        Assert.True(Tick(f.CanauxTVSECAMLChkBox(48)) And f.CanauxTVSECAMLChkBox(48).Enabled)
         Assert.False(f.Chk_DuplexGapSECAML.Checked Or f.CurrentDuplexGapSECAML)
         Assert.Equal("L21", f.mGlobalForm.mCanauxTV_SECAML_ListLocal(21).TooltipText)
         IO.File.Delete(Chemin)

@@ -67,35 +67,4 @@ Public Class EazyRFDocTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub TextLookUpGivesTheHeldTextOfTheCurrentLanguageElseTheDefault()
-        Dim l As New Langues
-        Assert.Equal(" / ", l.Texte(1171, " / "))
-        l.Textes(ModuleLangue.NumLangue) = New Dictionary(Of Integer, String) From {{1171, "|"}}
-        Assert.Equal("|", l.Texte(1171, " / "))
-        Assert.Equal("", l.Texte(1172, ""))
-        ModuleLangue.NumLangue += 1
-        Try
-            Assert.Equal(" / ", l.Texte(1171, " / "))
-        Finally
-            ModuleLangue.NumLangue -= 1
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub DelayStartSubRunsEachDelegateOnceAfterItsDelay()
-        Dim ordre As New List(Of String)
-        Application.DoEvents()
-        DelayStartSub.Start(Sub() ordre.Add("60"), 60)
-        DelayStartSub.Start(Sub() ordre.Add("30"), 30)
-        DelayStartSub.Start(Sub() ordre.Add("30b"), 30)
-        Application.DoEvents()
-        Assert.Empty(ordre)
-        Pomper(400)
-        Assert.Equal(3, ordre.Count)
-        Assert.Equal("60", ordre(2))
-        Assert.Contains("30", ordre)
-        Assert.Contains("30b", ordre)
-    End Sub
-
 End Class

@@ -69,13 +69,17 @@ Public Class GroupesUndoTests
         doc.Dispose()
     End Sub
 
+    ''' <summary>A user's event on a control: OnClick (toggles a box, then raises Click), OnDragDrop...</summary>
+    Private Shared Sub Lever(ByVal c As Control, ByVal nom As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(nom, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {e})
+    End Sub
+
     <Fact>
     Public Sub SectionFinishedIsRecordedAndFollowsUndoAndRedo()
         Dim doc As EazyRFDoc = NouveauDoc(1)
         Dim ms As MultiScenesForm = MultiScenes(doc)
         Dim s As EzRFSectData = doc.mGlobalForm.mCurrentGroup.mCurrentSection.mEzRFSectData
-        ' A user's click: OnClick toggles the box, then raises Click.
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(ms.SectTerminéCheckBox, {EventArgs.Empty})
+        Lever(ms.SectTerminéCheckBox, "OnClick", EventArgs.Empty)
         Assert.True(s.SectTerminé)
         Assert.Equal(2073, doc.mGlobalForm.UndoDataList(doc.mGlobalForm.UndoIndexPos).Command)
 
@@ -86,6 +90,47 @@ Public Class GroupesUndoTests
         Pomper(150)
         Assert.True(s.SectTerminé)
         Assert.True(ms.SectTerminéCheckBox.Checked)
+        ms.Dispose()
+        doc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AHeaderClickBringsTheMultiSceneViewAndItsBoxToTheNewCurrentGroup()
+        Dim doc As EazyRFDoc = NouveauDoc(3)
+        Dim gf As GlobalForm = doc.mGlobalForm
+        Dim ms As MultiScenesForm = MultiScenes(doc)
+        Lever(ms.SectTerminéCheckBox, "OnClick", EventArgs.Empty)
+        gf.GetGroupBand(0).GroupeGradientButton.PerformClick()
+        Assert.Equal(0, ms.GroupesListBox.SelectedIndex)
+        Assert.Equal("1", ms.GroupTitleLabel.Text)
+        Assert.False(ms.SectTerminéCheckBox.Checked)
+        Lever(ms.SectTerminéCheckBox, "OnClick", EventArgs.Empty)
+        Assert.True(gf.GetGroupBand(0).mCurrentSection.mEzRFSectData.SectTerminé)
+        Assert.True(gf.GetGroupBand(2).mCurrentSection.mEzRFSectData.SectTerminé)
+        ms.Dispose()
+        doc.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AfterADragUndoAndRedoActOnTheGroupOfEachEntry()
+        Dim doc As EazyRFDoc = NouveauDoc(3)
+        Dim gf As GlobalForm = doc.mGlobalForm
+        Dim ms As MultiScenesForm = MultiScenes(doc)
+        Dim grps As List(Of EzRFGrpData) = gf.mEzRFData.mGroupes.ToList()
+        Lever(ms.SectTerminéCheckBox, "OnClick", EventArgs.Empty)
+        ' Band 3 dropped on band 1: order 3, 1, 2, in the open view too.
+        Lever(gf.GetGroupBand(0).GroupGrad1, "OnDragDrop", New DragEventArgs(New DataObject(grps(2).GrpBnd), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+        Assert.Equal({grps(2), grps(0), grps(1)}, gf.mEzRFData.mGroupes)
+        Assert.Equal({"3", "1", "2"}, ms.GroupesListBox.Items.Cast(Of String)())
+        doc.UndoMenuItem.PerformClick()
+        Assert.False(grps(2).mSections(0).SectTerminé)
+        doc.UndoMenuItem.PerformClick()
+        Assert.Equal({grps(0), grps(1)}, gf.mEzRFData.mGroupes)
+        Assert.Equal(2, gf.PanelBandeaux.Controls.Count)
+        doc.RedoMenuItem.PerformClick()
+        doc.RedoMenuItem.PerformClick()
+        Assert.Equal({grps(0), grps(1), grps(2)}, gf.mEzRFData.mGroupes)
+        Assert.Equal({False, False, True}, grps.Select(Function(g) g.mSections(0).SectTerminé))
         ms.Dispose()
         doc.Dispose()
     End Sub

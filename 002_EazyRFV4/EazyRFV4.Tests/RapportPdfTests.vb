@@ -5,8 +5,6 @@ Public Class RapportPdfTests
     Private ReadOnly Doc As New EazyRFDoc
 
     Public Sub New()
-        ' Text 1171 (the page separator) is hidden; the tests hold one for the footers.
-        Langues.Courante.Textes(ModuleLangue.NumLangue) = New Dictionary(Of Integer, String) From {{1171, " of "}}
         ReportConfig.Current.HideEmptyFields = False
         ReportConfig.Current.Title = "Festival report"
         RapportParams.Courant.EnTeteComplet = False
@@ -14,7 +12,6 @@ Public Class RapportPdfTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Langues.Courante.Textes.Clear()
         Doc.Dispose()
         IO.File.Delete(Fichier)
     End Sub
@@ -60,6 +57,11 @@ Public Class RapportPdfTests
         Return texte
     End Function
 
+    ''' <summary>The last line of a page's text: its footer.</summary>
+    Private Shared Function Pied(ByVal page As String) As String
+        Return page.TrimEnd().Split(ChrW(10)).Last().Trim()
+    End Function
+
     Private Shared Sub Options(ByVal r As RapportForm, ByVal detail As Boolean, ByVal canaux As Boolean)
         r.mDetailFrm.ChkImprimerDetail.Checked = detail
         r.mDetailFrm.ChkImprimerCanaux.Checked = canaux
@@ -77,9 +79,11 @@ Public Class RapportPdfTests
                                           r.TxtVille.Text = "Lyon"
                                       End Sub)
         For Each attendu As String In {"Festival report", "Client", "ACME Events", "City", "Lyon", "Phone",
-                                       "Group 1", "1. Stage 1", "Mic 1-2", "502.000", "Group 2", "Stage 2", "1 of 1"}
+                                       "Group 1", "1. Stage 1", "Mic 1-2", "502.000", "Group 2", "Stage 2"}
             Assert.Contains(attendu, texte)
         Next
+        ' The footer: page number and total, with the hidden separator empty.
+        Assert.Equal("11", Pied(texte))
         Assert.DoesNotContain("Group 3", texte)
         Assert.DoesNotContain("Groups:", texte)
         ' Print only: the permissions hold in a protected file.
@@ -116,7 +120,7 @@ Public Class RapportPdfTests
         Dim pages As String() = texte.TrimEnd(ChrW(12)).Split(ChrW(12))
         Assert.True(pages.Length >= 2, texte)
         For i As Integer = 1 To pages.Length
-            Assert.Contains(i & " of " & pages.Length, pages(i - 1))
+            Assert.Equal(i & "" & pages.Length, Pied(pages(i - 1)))
         Next
         ' Reduced header on the next pages: the title and the event, no header box.
         Assert.Contains("Festival report - Summer fest", pages(1))

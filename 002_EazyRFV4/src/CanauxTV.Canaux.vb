@@ -20,8 +20,8 @@ Partial Public Class CanauxTV
         Next
     End Sub
 
-    ''' <summary>Reads back the channel states and names that SaveCustomSettingsTV wrote.</summary>
-    Private Sub InitialiserEtatCanaux()
+    ''' <summary>Reads back the channel states, selections and names that SaveCustomSettingsTV wrote.</summary>
+    Friend Sub InitialiserEtatCanaux()
         LireCanaux(PanelCanauxNTSC, "CanauxNTSC.txt", GlobalVariables.CanauxNTSC, 1, 69)
         LireCanaux(PanelCanauxPALBG, "CanauxPALBG.txt", GlobalVariables.CanauxPALBG, 1, 61)
         LireCanaux(PanelCanauxPALI, "CanauxPALI.txt", GlobalVariables.CanauxPALI, 1, 61)
@@ -30,7 +30,8 @@ Partial Public Class CanauxTV
 
     ''' <summary>
     ''' One channel file: three lines per channel (number, tick, value), NbOptions option lines,
-    ''' then the names of those channels up to DernierNom. The options come from the settings.
+    ''' then the names of those channels up to DernierNom. The options come from the settings. The
+    ''' tick is also the channel's Selected in Liste.
     ''' </summary>
     Private Sub LireCanaux(Of T As CanalTV_Item)(ByVal Panneau As Control, ByVal Fichier As String, ByVal Liste As List(Of T), ByVal NbOptions As Integer, ByVal DernierNom As Integer)
         If Not IO.File.Exists(Fichier) Then Exit Sub
@@ -45,6 +46,7 @@ Partial Public Class CanauxTV
                     Bouton.Value = Lignes(n + 2)
                 End If
             Next
+            If Canal - 2 < Liste.Count Then Liste(Canal - 2).Selected = CBool(Lignes(n + 1))
             Canaux.Add(Canal)
             n = n + 3
         End While

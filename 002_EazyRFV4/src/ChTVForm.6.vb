@@ -97,8 +97,8 @@ Partial Public Class ChTVForm
                             CanauxTVChkBox(Index).mState.Value = 0
                         End If
                     End Try
-                    ' A button whose tooltip is inactive ends up grey with tag 1, replacing any
-                    ' tag read from the file. This step has to stay after the tag assignment.
+                    ' A button whose state is not locked ends up grey with state 1, replacing any
+                    ' state read from the file. This step has to stay after the state assignment.
                     If (Not CanauxTVChkBox(Index).mState.Locked) Then
                         CanauxTVChkBox(Index).GradientStartColor = Color.Gray
                         CanauxTVChkBox(Index).GradientEndColor = Color.Gray

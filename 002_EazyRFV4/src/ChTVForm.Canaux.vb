@@ -123,27 +123,30 @@ Partial Public Class ChTVForm
         UpdateNbCanauxLocaux()
     End Sub
 
-    ' After a file is loaded: the buttons show the names read as tooltips and are redrawn.
+    ' After a file is loaded: the buttons show the names read as tooltips and are redrawn, and
+    ' from Debut on they are enabled as in the display routine's local pass: all but the blocked
+    ' ones from PremierBloque when the loaded block flag is on.
     Private Sub AfficherCanauxNTSC()
-        AfficherNomsCanaux(CanauxTVChkBox, mGlobalForm.mCanauxTV_NTSC_ListLocal)
+        AfficherNomsCanaux(CanauxTVChkBox, mGlobalForm.mCanauxTV_NTSC_ListLocal, 0, 50, CurrentBloquerCanauxNTSC)
     End Sub
 
     Private Sub AfficherCanauxPALBG()
-        AfficherNomsCanaux(CanauxTVPALBGChkBox, mGlobalForm.mCanauxTV_PALBG_ListLocal)
+        AfficherNomsCanaux(CanauxTVPALBGChkBox, mGlobalForm.mCanauxTV_PALBG_ListLocal, 0, 59, CurrentBloquerCanauxPALBG)
     End Sub
 
     Private Sub UpdateCanauxPALI()
-        AfficherNomsCanaux(CanauxTVPALIChkBox, mGlobalForm.mCanauxTV_PALI_ListLocal)
+        AfficherNomsCanaux(CanauxTVPALIChkBox, mGlobalForm.mCanauxTV_PALI_ListLocal, 19, 46, CurrentBloquerCanauxPALI)
     End Sub
 
     Private Sub UpdateCanauxSECAML()
-        AfficherNomsCanaux(CanauxTVSECAMLChkBox, mGlobalForm.mCanauxTV_SECAML_ListLocal)
+        AfficherNomsCanaux(CanauxTVSECAMLChkBox, mGlobalForm.mCanauxTV_SECAML_ListLocal, 19, 47, CurrentBloquerCanauxSECAML)
     End Sub
 
-    Private Sub AfficherNomsCanaux(Of T As CanalTV_Item)(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal Liste As List(Of T))
+    Private Sub AfficherNomsCanaux(Of T As CanalTV_Item)(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal Liste As List(Of T), ByVal Debut As Integer, ByVal PremierBloque As Integer, ByVal Bloquer As Boolean)
         For i As Integer = 0 To Liste.Count - 1
             If Boutons(i) IsNot Nothing Then
                 ToolTip1.SetToolTip(Boutons(i), Liste(i).TooltipText)
+                If i >= Debut Then Boutons(i).Enabled = Not (Bloquer And i >= PremierBloque)
                 Boutons(i).Invalidate()
             End If
         Next

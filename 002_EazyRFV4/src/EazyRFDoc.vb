@@ -21,6 +21,10 @@ Public Class EazyRFDoc
         mGlobalForm.BringToFront()
         mGlobalForm.Show()
         mGlobalForm.MajMenusUndo()
+        ' The channel selections saved by the options page come back at the start.
+        Using Page As New CanauxTV
+            Page.InitialiserEtatCanaux()
+        End Using
     End Sub
 
     Private Sub UndoMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles UndoMenuItem.Click
@@ -36,7 +40,7 @@ Public Class EazyRFDoc
     End Sub
 
     ''' <summary>An open multi-scene view follows what the document's commands changed.</summary>
-    Private Sub MajMultiScenes()
+    Friend Sub MajMultiScenes()
         If mMultiScenesForm IsNot Nothing AndAlso Not mMultiScenesForm.IsDisposed Then mMultiScenesForm.MajDepuisDocument()
     End Sub
 

@@ -297,6 +297,7 @@ Partial Public Class GlobalForm
             grps.Remove(b.mEzRFGrpData)
             grps.Insert(n, b.mEzRFGrpData)
             mGlobalForm.PanelBandeaux.Controls.SetChildIndex(b.GroupGrad1, n)
+            mGlobalForm.mEazyRFDoc.MajMultiScenes()
         End Sub
 
         Private Sub GroupeBand_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
@@ -312,9 +313,10 @@ Partial Public Class GlobalForm
             mDragDepart = Rectangle.Empty
         End Sub
 
-        ''' <summary>Makes this group the current one and gives its band the keyboard.</summary>
+        ''' <summary>Makes this group the current one, in an open multi-scene view too, and gives its band the keyboard.</summary>
         Friend Sub Selectionner()
             mGlobalForm.SetCurrentGroup(Me)
+            mGlobalForm.mEazyRFDoc.MajMultiScenes()
             GroupGrad1.Focus()
         End Sub
 
@@ -355,7 +357,8 @@ Partial Public Class GlobalForm
 
     ''' <summary>
     ''' One entry of the undo history. SectionTerminée and AppareilTerminé hold the value before
-    ''' the action; GrpData holds the group an entry 1001 added.
+    ''' the action; GrpData holds the group of the entry (for 1001, the group it added), which
+    ''' Undo and Redo follow rather than CurrentGrpNdx once the bands are reordered.
     ''' </summary>
     Public Class UndoData
         Public Command As Integer
@@ -464,7 +467,7 @@ Partial Public Class GlobalForm
         Dim u As UndoData = UndoDataList(UndoIndexPos)
         Select Case u.Command
             Case 1001
-                RetirerGroupe(u.CurrentGrpNdx)
+                RetirerGroupe(mEzRFData.mGroupes.IndexOf(u.GrpData))
             Case 2073
                 Dim s As SectionBand = SelectionnerCible(u)
                 If s IsNot Nothing Then s.mEzRFSectData.SectTerminé = u.SectionTerminée
@@ -487,7 +490,7 @@ Partial Public Class GlobalForm
 
     ''' <summary>Makes the group and section of entry u current; returns that section.</summary>
     Private Function SelectionnerCible(ByVal u As UndoData) As SectionBand
-        Dim b As GroupeBand = GetGroupBand(u.CurrentGrpNdx)
+        Dim b As GroupeBand = If(u.GrpData Is Nothing, GetGroupBand(u.CurrentGrpNdx), u.GrpData.GrpBnd)
         If b Is Nothing Then Return Nothing
         SetCurrentGroup(b)
         Dim s As SectionBand = GetSectionBand(b, u.CurrentSectNdx)

@@ -309,6 +309,7 @@ Partial Public Class MultiScenesForm
         u.Command = 2073
         u.CurrentDay = SelectJour
         u.CurrentGrpNdx = mEzRFData.mGroupes.IndexOf(g.mEzRFGrpData)
+        u.GrpData = g.mEzRFGrpData
         u.CurrentSectNdx = g.mEzRFGrpData.mSections.IndexOf(s)
         u.SectionTerminée = s.SectTerminé
         s.SectTerminé = SectTerminéCheckBox.Checked

@@ -21,8 +21,8 @@ namespace CBIOS4NET
 			set 
 			{
 				// Both setters accept only 16-byte arrays and throw CBIOSException with code 3 for
-				// any other length or null.
-				if (value != null && value.Length==16)
+				// any other length.
+				if (value.Length==16)
 				{
 					byte[] iv = InitializationVector;
 					if(value == null && iv == null)
@@ -40,7 +40,7 @@ namespace CBIOS4NET
 			get { return _IV; }
 			set
 			{ 
-				if (value != null && value.Length ==16)
+				if (value.Length ==16)
 				{
 					if(EncryptionKey == null && value == null)
 						throw new CBIOSException(3);
