@@ -109,6 +109,7 @@ Public Class ChTVFormTests
             Assert.False(Tick(f.CanauxTVChkBox(50)) Or f.CanauxTVChkBox(50).Enabled)
             Assert.True(Tick(f.CanauxTVSECAMLChkBox(46)) And f.CanauxTVSECAMLChkBox(46).Enabled)
             Assert.False(Tick(f.CanauxTVSECAMLChkBox(47)) Or f.CanauxTVSECAMLChkBox(47).Enabled)
+            Assert.False(f.CanauxTVSECAMLChkBox(67).Enabled)
             Assert.True(f.Chk_BloquerCanauxNTSC.Checked)
             f.Close()
         Finally
@@ -126,6 +127,7 @@ Public Class ChTVFormTests
                                                r("ImageDsp") = (i = 0 Or i = 10 Or i = 50 Or i = 68)
                                                r("Tag") = 1
                                                r("TooltipText") = "Ch" & i
+                                               r("Description") = "Ch" & i
                                            End Sub)
         Charger(f, Chemin)
         Assert.True(f.Chk_BloquerCanauxNTSC.Checked)
@@ -137,6 +139,13 @@ Public Class ChTVFormTests
         Assert.Equal("Ch10", f.mGlobalForm.mCanauxTV_NTSC_ListLocal(10).TooltipText)
         Assert.Equal("", f.mGlobalForm.mCanauxTV_NTSC_ListLocal(53).TooltipText)
         Assert.StartsWith(" 3", f.TagWin.Text)
+        ' PAL B/G and PAL I have fewer buttons: the same file fills theirs and the rest is left.
+        f.Btn_PALBG.PerformClick()
+        Charger(f, Chemin)
+        Assert.True(Tick(f.CanauxTVPALBGChkBox(50)))
+        f.Btn_PALI.PerformClick()
+        Charger(f, Chemin)
+        Assert.Equal("Ch59", f.mGlobalForm.mCanauxTV_PALI_ListLocal(59).TooltipText)
         IO.File.Delete(Chemin)
 
         ' A missing file shows a message and changes nothing.
@@ -158,7 +167,7 @@ Public Class ChTVFormTests
         Dim g As New GlobalForm
         g.mBloquerCanauxSECAML = True
         Dim f As ChTVForm = Ouvrir(StandardVideo.SECAML, True, g)
-        Assert.False(f.CanauxTVSECAMLChkBox(48).Enabled)
+        Assert.False(f.CanauxTVSECAMLChkBox(48).Enabled Or f.CanauxTVSECAMLChkBox(64).Enabled)
         f.CanauxTVSECAMLChkBox(20).mState.Locked = True
         f.CanauxTVSECAMLChkBox(20).mState.Value = 7
         Dim Chemin As String = Fichier(65, Sub(r, i)
@@ -172,7 +181,7 @@ Public Class ChTVFormTests
         Assert.Equal(7, f.CanauxTVSECAMLChkBox(20).mState.Value)
         Assert.Equal(1, f.CanauxTVSECAMLChkBox(21).mState.Value)
         Assert.False(f.Chk_BloquerCanauxSECAML.Checked)
-        Assert.True(Tick(f.CanauxTVSECAMLChkBox(48)) And f.CanauxTVSECAMLChkBox(48).Enabled)
+        Assert.True(Tick(f.CanauxTVSECAMLChkBox(48)) And f.CanauxTVSECAMLChkBox(48).Enabled And f.CanauxTVSECAMLChkBox(64).Enabled)
         Assert.False(f.Chk_DuplexGapSECAML.Checked Or f.CurrentDuplexGapSECAML)
         Assert.Equal("L21", f.mGlobalForm.mCanauxTV_SECAML_ListLocal(21).TooltipText)
         IO.File.Delete(Chemin)

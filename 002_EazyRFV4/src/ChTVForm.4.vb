@@ -150,6 +150,17 @@ Partial Public Class ChTVForm
                 End If
             Next
         End If
+        Me.BloquerCanauxSECAMLHorsListe()
+    End Sub
+
+    ''' <summary>
+    ''' Slots 64 to 67 (channels 66 to 69) have no entry in the channel lists, so the passes above
+    ''' and the file load leave them out: they follow the block alone, disabled while it is on.
+    ''' </summary>
+    Private Sub BloquerCanauxSECAMLHorsListe()
+        For CanalTVIndex As Integer = 64 To 67
+            Me.CanauxTVSECAMLChkBox(CanalTVIndex).Enabled = Not Me.CurrentBloquerCanauxSECAML
+        Next
     End Sub
     ''' <summary>
     ''' Clicking the standard already active exits early. CurrentBtn is Nothing before the first

@@ -164,7 +164,8 @@ Partial Public Class ChTVForm
                 Chk_BloquerCanauxPALBG.Checked = False
             End If
 
-            CanauxTVChkBoxCount = mCanauxTVDtDataTable.Rows.Count - 1
+            ' Rows past the last button (a file saved for another standard) are left out.
+            CanauxTVChkBoxCount = Math.Min(mCanauxTVDtDataTable.Rows.Count, CanauxTVPALBGChkBox.Length) - 1
             For Index As Integer = 0 To CanauxTVChkBoxCount
                 ' Indices 11 to 18 are always skipped, so those buttons and list entries keep
                 ' their previous values whatever the file contains.

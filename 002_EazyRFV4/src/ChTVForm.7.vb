@@ -56,7 +56,8 @@ Partial Public Class ChTVForm
                 Chk_BloquerCanauxPALI.Checked = False
             End If
 
-            x = lTblCanauxPALI.Rows.Count - 1
+            ' Rows past the last button (a file saved for another standard) are left out.
+            x = Math.Min(lTblCanauxPALI.Rows.Count, CanauxTVPALIChkBox.Length) - 1
 
             ' The row index doubles as the index into the button array and the local channel
             ' list, so row order in the file must match button order.

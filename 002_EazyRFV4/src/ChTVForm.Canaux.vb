@@ -140,6 +140,7 @@ Partial Public Class ChTVForm
 
     Private Sub UpdateCanauxSECAML()
         AfficherNomsCanaux(CanauxTVSECAMLChkBox, mGlobalForm.mCanauxTV_SECAML_ListLocal, 19, 47, CurrentBloquerCanauxSECAML)
+        BloquerCanauxSECAMLHorsListe()
     End Sub
 
     Private Sub AfficherNomsCanaux(Of T As CanalTV_Item)(ByVal Boutons() As RegisControlLibrary.GradientButton, ByVal Liste As List(Of T), ByVal Debut As Integer, ByVal PremierBloque As Integer, ByVal Bloquer As Boolean)

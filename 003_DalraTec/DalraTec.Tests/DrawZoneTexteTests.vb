@@ -2,8 +2,8 @@ Imports DalraTec
 
 Public Class DrawZoneTexteTests
 
-    ' Draws one line into a white bitmap and returns the bounds of what changed.
-    Private Shared Function Dessine(Zone As ZoneTexte, Rect As Rectangle) As Rectangle
+    ' Draws the zone into a white bitmap and returns the bounds of what changed (or of the pixels Encre picks).
+    Private Shared Function Dessine(Zone As ZoneTexte, Rect As Rectangle, Optional Encre As Func(Of Color, Boolean) = Nothing) As Rectangle
         Using Bmp As New Bitmap(300, 120), g As Graphics = Graphics.FromImage(Bmp)
             g.Clear(Color.White)
             Zone.MeasureZoneTexte(g)
@@ -11,7 +11,7 @@ Public Class DrawZoneTexteTests
             Dim MinX As Integer = Integer.MaxValue, MinY As Integer = Integer.MaxValue, MaxX As Integer = -1, MaxY As Integer = -1
             For y As Integer = 0 To Bmp.Height - 1
                 For x As Integer = 0 To Bmp.Width - 1
-                    If Bmp.GetPixel(x, y).ToArgb <> Color.White.ToArgb Then
+                    If If(Encre, Function(c) c.ToArgb <> Color.White.ToArgb)(Bmp.GetPixel(x, y)) Then
                         MinX = Math.Min(MinX, x) : MaxX = Math.Max(MaxX, x)
                         MinY = Math.Min(MinY, y) : MaxY = Math.Max(MaxY, y)
                     End If
@@ -49,6 +49,31 @@ Public Class DrawZoneTexteTests
         Assert.True(Pres.Left < 10, Pres.ToString)
         Assert.InRange(Centre.Left + Centre.Width \ 2, 130, 170)
         Assert.True(Loin.Right > 280, Loin.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub RunsAndLinesDoNotOverlap()
+        Dim Bleu As New StyleTxt
+        Bleu.TextColor = Color.Blue
+        Dim Noir As Func(Of Color, Boolean) = Function(c) c.R < 200 AndAlso Math.Abs(CInt(c.B) - c.R) < 30
+        Dim EnBleu As Func(Of Color, Boolean) = Function(c) CInt(c.B) - c.R > 60
+        Dim Rect As New Rectangle(0, 0, 300, 120)
+
+        ' A tall run then a short one: the next line starts below the tall one.
+        Dim Lignes As ZoneTexte = Zone(StringAlignment.Near, "")
+        Dim Grand As New StyleTxt
+        Grand.TextFont = New Font("DejaVu Sans", 28)
+        Lignes.AddSuite("H", Grand)
+        Lignes.AddSuite("b")
+        Lignes.AddLigneText("x", Bleu)
+        Assert.True(Dessine(Lignes, Rect, EnBleu).Top >= Dessine(Lignes, Rect, Noir).Bottom)
+
+        ' A run pushed right by its StartX: the run after it starts where it ends.
+        Dim Suites As ZoneTexte = Zone(StringAlignment.Near, "a")
+        Dim Lgn As LigneTxt = Suites.mSections(0).mLignes(0)
+        Lgn.AddSuite("b", New Point(100, 0))
+        Lgn.AddSuite("c", Bleu)
+        Assert.True(Dessine(Suites, Rect, EnBleu).Left >= Dessine(Suites, Rect, Noir).Right)
     End Sub
 
 End Class

@@ -59,6 +59,18 @@ Public Class ZoneTexteTests
         Assert.Null(Zone.ReadSuiteMots())
         ' A new start reads from the first run again.
         Assert.Equal("Titre", Zone.StartReadSuiteMots().Mots)
+        ' A section read to its end and reset reads again from its first line.
+        Dim Sect As SectionTxt = Zone.mSections(0)
+        While Sect.ReadSuiteMots() IsNot Nothing
+        End While
+        Sect.ResetReadSuitePos()
+        Assert.Equal("Titre", Sect.ReadSuiteMots().Mots)
+        ' Empty sections, however many, are passed over.
+        Dim Vides As New ZoneTexte
+        Vides.AddSection()
+        Vides.AddSection()
+        Vides.AddLigneText("Après", 2)
+        Assert.Equal("Après", Vides.StartReadSuiteMots().Mots)
     End Sub
 
     <Fact>

@@ -107,8 +107,9 @@ Public Class SectionTxt
     ''' Réinitialise la position de lecture des sections
     ''' </summary>
     Public Sub ResetReadSuitePos()
-        ' Only the position inside each line is set back to 0. ReadLgnPos keeps its value, so
-        ' reading goes on from the current line.
+        ' The line and the position inside each line are set back to 0, so reading starts again
+        ' from the first line.
+        ReadLgnPos = 0
         For i As Integer = 0 To mLignes.Count - 1
             mLignes(i).ReadSuitePos = 0
         Next

@@ -127,8 +127,8 @@ Public Class ZoneTexte
         If ReadSectPos < mSections.Count Then
             uneSect = mSections(ReadSectPos)
             Suite = uneSect.ReadSuiteMots
-            ' When the current section yields nothing, reading moves on to the following section.
-            If IsNothing(Suite) Then
+            ' While the current section yields nothing, reading moves on to the following section.
+            While IsNothing(Suite)
                 'si rien trouvé, on prend la section suivante
                 If ReadSectPos + 1 < mSections.Count Then
                     ReadSectPos = ReadSectPos + 1
@@ -137,7 +137,7 @@ Public Class ZoneTexte
                 Else
                     Return Nothing 'tout a été lu
                 End If
-            End If
+            End While
 
             Return Suite
         Else
@@ -206,7 +206,7 @@ Public Class ZoneTexte
                     ' baseline.
                     uneLgn.CellDescent = Math.Max(uneLgn.CellDescent, Dscnt)
 
-                    TrMn = CInt(TrMn + uneSize.Width)
+                    TrMn = CInt(unesuiteMot.PosMotX + uneSize.Width)
 
                 Next SuitePos
 
@@ -292,7 +292,7 @@ Public Class ZoneTexte
                     Dscnt = CInt(uneSt.TextFont.FontFamily.GetCellDescent(CType(uneSt.GetFontStyle, FontStyle)) * TrMnPas)
                     uneLgn.CellDescent = Math.Max(uneLgn.CellDescent, Dscnt)
 
-                    TrMn = CInt(TrMn + uneSize.Width)
+                    TrMn = CInt(unesuiteMot.PosMotX + uneSize.Width)
 
                 Next SuitePos
 
@@ -390,14 +390,16 @@ Public Class ZoneTexte
 
 
                     uneSize = g.MeasureString(unesuiteMot.Mots, uneSt.TextFont)
-                    uneLgn.Height = CInt(Math.Max(uneLgn.Interligne, uneSize.Height))
+                    uneLgn.Height = CInt(Math.Max(uneLgn.Height, uneSize.Height))
                     XsectMem = CInt(XsectMem + (uneSize.Width + unesuiteMot.StartX))
 
                     'Dessin avec offset
                     RectAff = New Rectangle(XAffichg, YAffichg, rect.Width - 4, CInt(uneSize.Height))
                     ' PosMotX and StartY come from MeasureZoneTexte, so a measure call must run
                     ' before drawing or runs land at stale or zero offsets.
-                    g.DrawString(unesuiteMot.Mots, uneSt.TextFont, New SolidBrush(uneSt.TextColor), XAffichg, YAffichg)
+                    Using Pinceau As New SolidBrush(uneSt.TextColor)
+                        g.DrawString(unesuiteMot.Mots, uneSt.TextFont, Pinceau, XAffichg, YAffichg)
+                    End Using
 
                 Next SuitePos
 
@@ -410,6 +412,7 @@ Public Class ZoneTexte
 
         If Not IsNothing(oldClip) Then
             g.SetClip(oldClip, System.Drawing.Drawing2D.CombineMode.Replace)
+            oldClip.Dispose()
         End If
     End Sub
 

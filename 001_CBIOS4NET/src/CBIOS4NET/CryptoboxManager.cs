@@ -229,11 +229,12 @@ namespace CBIOS4NET
 
         internal static void OnCBIOSNotify(CBIOSNotifyEventArgs e)
         {
-            // The handler is read twice. A remove on another thread between the check and the call
-            // could leave it null.
-            if (CBIOSNotifyHandler != null)
+            // The handler is read once, so a remove on another thread cannot leave it null between
+            // the check and the call.
+            CBIOSNotifyEventHandler handler = CBIOSNotifyHandler;
+            if (handler != null)
             {
-                CBIOSNotifyHandler(e);
+                handler(e);
             }
         }
 

@@ -113,9 +113,8 @@ namespace CBIOS4NET
             [return: MarshalAs(UnmanagedType.U1)]
             get
             {
-                // This reports true while connected, yet Add, Remove and Clear still accept
-                // changes then.
-                return _isConnected;
+                // Add, Remove and Clear accept changes whether connected or not.
+                return false;
             }
         }
 

@@ -20,9 +20,9 @@ namespace CBIOS4NET
 			get { return _key; }
 			set 
 			{
-				// Both setters accept only 16-byte arrays and throw CBIOSException with code 3 for
-				// any other length.
-				if (value.Length==16)
+				// Both setters accept only 16-byte arrays, or null while the other value is set, and
+				// throw CBIOSException with code 3 otherwise.
+				if (value == null || value.Length==16)
 				{
 					byte[] iv = InitializationVector;
 					if(value == null && iv == null)
@@ -40,7 +40,7 @@ namespace CBIOS4NET
 			get { return _IV; }
 			set
 			{ 
-				if (value.Length ==16)
+				if (value == null || value.Length ==16)
 				{
 					if(EncryptionKey == null && value == null)
 						throw new CBIOSException(3);

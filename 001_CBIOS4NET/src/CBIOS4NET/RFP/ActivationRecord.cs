@@ -419,9 +419,9 @@ namespace CBIOS4NET.RFP
             get
             {
                 byte[] memory = _memory;
-                // A zero-length array throws ArgumentException when the payload is read, not when
-                // SetMemory is called.
-                if (memory.Length > 0)
+                // A missing or zero-length array throws ArgumentException when the payload is read,
+                // not when SetMemory is called.
+                if (memory != null && memory.Length > 0)
                 {
                     return memory;
                 }
