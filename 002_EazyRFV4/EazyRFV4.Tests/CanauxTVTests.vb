@@ -63,6 +63,8 @@ Public Class CanauxTVTests
         p = f.PageCanauxTV
         Assert.True(p.CheckBloquerSECAML.Checked)
         Assert.True(p.CheckDuplexGapSECAML.Checked)
+        ' Saved unticked, the 10 MHz box can still be ticked while block and duplex gap are on.
+        Assert.True(p.CheckDuplexGap10MHzSECAML.Enabled)
         Assert.True(Bouton(p.PanelCanauxSECAML, "CH30GrdBtnSecamL").mImagesList(0).ImageDsp)
         Assert.False(Bouton(p.PanelCanauxSECAML, "CH31GrdBtnSecamL").mImagesList(0).ImageDsp)
         f.Close()
