@@ -4,18 +4,18 @@ Option Explicit On
 Public Class StyleTxt
 
     'Attributs Prives
-    Private QIUI3ne7Oo As Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular) 'font de caractere
+    Private mTextFont As Font = New Font("Microsoft Sans Serif", 8.25, FontStyle.Regular) 'font de caractere
     ''' <summary>
     ''' Kept beside the font; the TextFont setter and the copy constructor keep both in step.
     ''' </summary>
-    Private zcjIUejjAR As FontStyle = FontStyle.Regular                                    'font de caractere
-    Private dypIG4bT4C As StringFormat = New StringFormat                                   'Align de caractere
-    Private fkxI0bsOju As Color = Color.Black                                               'Couleur
+    Private mFontStyle As FontStyle = FontStyle.Regular     'font de caractere
+    Private mFormat As StringFormat = New StringFormat      'Align de caractere
+    Private mTextColor As Color = Color.Black               'Couleur
 
     'Constructeur Par defaut
     Public Sub New()
 
-        dypIG4bT4C.Alignment = StringAlignment.Near         'gauche -> droite
+        mFormat.Alignment = StringAlignment.Near         'gauche -> droite
         Return
 
     End Sub
@@ -25,12 +25,12 @@ Public Class StyleTxt
 
         ' New Font and StringFormat objects are made so the copy shares none with Style. A missing
         ' font becomes Courier New, not the default Microsoft Sans Serif.
-        QIUI3ne7Oo = Nothing
+        mTextFont = Nothing
         'controle les proprietes
-        If IsNothing(Style.QIUI3ne7Oo) Then : QIUI3ne7Oo = New Font("Courier New", 8.25, FontStyle.Regular) : Else : QIUI3ne7Oo = New Font(Style.QIUI3ne7Oo, Style.QIUI3ne7Oo.Style) : End If
-        If IsNothing(CType(Style.zcjIUejjAR, Object)) Then : zcjIUejjAR = FontStyle.Regular : Else : zcjIUejjAR = Style.zcjIUejjAR : End If
-        fkxI0bsOju = Style.fkxI0bsOju
-        dypIG4bT4C = New StringFormat(Style.dypIG4bT4C)             'Align de caractere
+        If IsNothing(Style.mTextFont) Then : mTextFont = New Font("Courier New", 8.25, FontStyle.Regular) : Else : mTextFont = New Font(Style.mTextFont, Style.mTextFont.Style) : End If
+        If IsNothing(Style.mFontStyle) Then : mFontStyle = FontStyle.Regular : Else : mFontStyle = Style.mFontStyle : End If
+        mTextColor = Style.mTextColor
+        mFormat = New StringFormat(Style.mFormat)             'Align de caractere
 
         Return
 
@@ -41,12 +41,12 @@ Public Class StyleTxt
     Public Property TextFont As Font
 
         Get
-            Return QIUI3ne7Oo
+            Return mTextFont
         End Get
         Set(value As Font)
             ' Stores the given Font itself. value must not be Nothing, since its Style is read.
-            QIUI3ne7Oo = value
-            zcjIUejjAR = value.Style
+            mTextFont = value
+            mFontStyle = value.Style
         End Set
     End Property
 
@@ -55,26 +55,26 @@ Public Class StyleTxt
     ''' </summary>
     Public ReadOnly Property GetFontStyle
         Get
-            Return zcjIUejjAR
+            Return mFontStyle
         End Get
     End Property
 
     Public Property TextColor As Color
         Get
-            Return fkxI0bsOju
+            Return mTextColor
         End Get
         Set(value As Color)
-            fkxI0bsOju = value
+            mTextColor = value
         End Set
     End Property
 
     'control de l'alignement
     Public Property Align() As StringAlignment
         Get
-            Return dypIG4bT4C.Alignment
+            Return mFormat.Alignment
         End Get
         Set(ByVal value As StringAlignment)
-            dypIG4bT4C.Alignment = value
+            mFormat.Alignment = value
         End Set
     End Property
 
