@@ -154,11 +154,11 @@ Public Class ZoneTexte
         Dim uneLgn As LigneTxt
         Dim unesuiteMot As SuiteMots
         Dim uneSt As StyleTxt
-        Dim TrMn As Int32
+        Dim FinSuiteX As Int32
         Dim Dscnt As Int32
         Dim EmHg As Int32
-        Dim TrMnH As Int32
-        Dim TrMnPas As Single
+        Dim HauteurSect As Int32
+        Dim EchelleEm As Single
 
         Dim uneSize As SizeF
         Dim SizeText As New SizeF(0, 0)
@@ -168,7 +168,7 @@ Public Class ZoneTexte
 
         For SectionPos As Integer = 0 To mSections.Count - 1
             uneSect = mSections(SectionPos)
-            TrMnH = 0
+            HauteurSect = 0
             For LignePos As Integer = 0 To uneSect.mLignes.Count - 1
 
                 uneLgn = uneSect.mLignes(LignePos)
@@ -177,7 +177,7 @@ Public Class ZoneTexte
 
                 uneLgn.Width = 0
                 uneLgn.Height = uneLgn.Interligne
-                TrMn = 0
+                FinSuiteX = 0
 
                 For SuitePos As Integer = 0 To uneLgn.mSuite.Count - 1
                     unesuiteMot = uneLgn.mSuite(SuitePos)
@@ -185,7 +185,7 @@ Public Class ZoneTexte
 
                     ' A run starts after the runs before it unless its own StartX is further
                     ' right. Example: earlier widths 40, StartX 10 gives 40.
-                    unesuiteMot.PosMotX = Math.Max(TrMn, unesuiteMot.StartX)
+                    unesuiteMot.PosMotX = Math.Max(FinSuiteX, unesuiteMot.StartX)
 
                     uneSize = g.MeasureString(unesuiteMot.Mots, uneSt.TextFont)
                     unesuiteMot.Width = CInt(uneSize.Width)
@@ -200,13 +200,13 @@ Public Class ZoneTexte
                     EmHg = uneSt.TextFont.FontFamily.GetEmHeight(CType(uneSt.GetFontStyle, FontStyle))
                     ' Converts font design units to the font's size units. Example: Size 10, em
                     ' height 2048, cell descent 410 gives a descent of 2.
-                    TrMnPas = uneSt.TextFont.Size / EmHg
-                    Dscnt = CInt(uneSt.TextFont.FontFamily.GetCellDescent(CType(uneSt.GetFontStyle, FontStyle)) * TrMnPas)
+                    EchelleEm = uneSt.TextFont.Size / EmHg
+                    Dscnt = CInt(uneSt.TextFont.FontFamily.GetCellDescent(CType(uneSt.GetFontStyle, FontStyle)) * EchelleEm)
                     ' The line keeps the largest descent of its runs, so mixed fonts share one
                     ' baseline.
                     uneLgn.CellDescent = Math.Max(uneLgn.CellDescent, Dscnt)
 
-                    TrMn = CInt(unesuiteMot.PosMotX + uneSize.Width)
+                    FinSuiteX = CInt(unesuiteMot.PosMotX + uneSize.Width)
 
                 Next SuitePos
 
@@ -214,7 +214,6 @@ Public Class ZoneTexte
                 'Calcul propre pour chaque ligne donc, et chaque zone text ne se calibrera pas de la même façon
                 For SuitePos As Integer = 0 To uneLgn.mSuite.Count - 1
                     unesuiteMot = uneLgn.mSuite(SuitePos)
-                    uneSt = unesuiteMot.GetStyleText
                     ' Shorter runs are pushed down to sit on a shared baseline. Example: line
                     ' height 20, descent 3, run height 14 gives StartY 3. Runs as tall as the line
                     ' keep their StartY.
@@ -224,7 +223,7 @@ Public Class ZoneTexte
                 Next SuitePos
 
                 ' Each line adds its height plus its own StartY offset to the section height.
-                TrMnH = TrMnH + (uneLgn.Height + uneLgn.StartY)
+                HauteurSect = HauteurSect + (uneLgn.Height + uneLgn.StartY)
 
                 SizeText.Width = Math.Max(SizeText.Width, uneSect.StartX + uneLgn.Width)
 
@@ -232,7 +231,7 @@ Public Class ZoneTexte
 
             ' Sections are not stacked: the height is the largest section StartY plus that
             ' section's line total, so sections overlap unless their StartY values set them apart.
-            SizeText.Height = Math.Max(SizeText.Height, uneSect.StartY + TrMnH)
+            SizeText.Height = Math.Max(SizeText.Height, uneSect.StartY + HauteurSect)
 
         Next SectionPos
 
@@ -248,11 +247,11 @@ Public Class ZoneTexte
         Dim uneLgn As LigneTxt
         Dim unesuiteMot As SuiteMots
         Dim uneSt As StyleTxt
-        Dim TrMn As Int32
+        Dim FinSuiteX As Int32
         Dim Dscnt As Int32
         Dim EmHg As Int32
-        Dim TrMnH As Int32
-        Dim TrMnPas As Single
+        Dim HauteurSect As Int32
+        Dim EchelleEm As Single
 
         Dim uneSize As SizeF
         Dim SizeText As New SizeF
@@ -261,7 +260,7 @@ Public Class ZoneTexte
 
         For SectionPos As Integer = 0 To mSections.Count - 1
             uneSect = mSections(SectionPos)
-            TrMnH = 0
+            HauteurSect = 0
             For LignePos As Integer = 0 To uneSect.mLignes.Count - 1
                 uneLgn = uneSect.mLignes(LignePos)
 
@@ -271,13 +270,13 @@ Public Class ZoneTexte
 
                 uneLgn.Width = 0
                 uneLgn.Height = uneLgn.Interligne
-                TrMn = 0
+                FinSuiteX = 0
 
                 For SuitePos As Integer = 0 To uneLgn.mSuite.Count - 1
                     unesuiteMot = uneLgn.mSuite(SuitePos)
                     uneSt = unesuiteMot.GetStyleText
 
-                    unesuiteMot.PosMotX = Math.Max(TrMn, unesuiteMot.StartX)
+                    unesuiteMot.PosMotX = Math.Max(FinSuiteX, unesuiteMot.StartX)
 
                     uneSize = g.MeasureString(unesuiteMot.Mots, uneSt.TextFont)
                     unesuiteMot.Width = CInt(uneSize.Width)
@@ -288,11 +287,11 @@ Public Class ZoneTexte
 
                     'Calculer ascent , descent
                     EmHg = uneSt.TextFont.FontFamily.GetEmHeight(CType(uneSt.GetFontStyle, FontStyle))
-                    TrMnPas = uneSt.TextFont.Size / EmHg
-                    Dscnt = CInt(uneSt.TextFont.FontFamily.GetCellDescent(CType(uneSt.GetFontStyle, FontStyle)) * TrMnPas)
+                    EchelleEm = uneSt.TextFont.Size / EmHg
+                    Dscnt = CInt(uneSt.TextFont.FontFamily.GetCellDescent(CType(uneSt.GetFontStyle, FontStyle)) * EchelleEm)
                     uneLgn.CellDescent = Math.Max(uneLgn.CellDescent, Dscnt)
 
-                    TrMn = CInt(unesuiteMot.PosMotX + uneSize.Width)
+                    FinSuiteX = CInt(unesuiteMot.PosMotX + uneSize.Width)
 
                 Next SuitePos
 
@@ -300,19 +299,18 @@ Public Class ZoneTexte
                 'Calcul propre pour chaque ligne donc, et chaque zone text ne se calibrera pas de la même façon
                 For SuitePos As Integer = 0 To uneLgn.mSuite.Count - 1
                     unesuiteMot = uneLgn.mSuite(SuitePos)
-                    uneSt = unesuiteMot.GetStyleText
                     If unesuiteMot.Height < uneLgn.Height Then
                         unesuiteMot.StartY = uneLgn.Height - uneLgn.CellDescent - unesuiteMot.Height
                     End If
                 Next SuitePos
 
-                TrMnH = TrMnH + (uneLgn.Height + uneLgn.StartY)
+                HauteurSect = HauteurSect + (uneLgn.Height + uneLgn.StartY)
 
                 SizeText.Width = Math.Max(SizeText.Width, uneSect.StartX + uneLgn.Width)
 
             Next LignePos
 
-            SizeText.Height = Math.Max(SizeText.Height, uneSect.StartY + TrMnH)
+            SizeText.Height = Math.Max(SizeText.Height, uneSect.StartY + HauteurSect)
 
         Next SectionPos
 
@@ -340,14 +338,12 @@ Public Class ZoneTexte
         Dim uneSize As SizeF
 
         Dim YsectMem As Integer
-        Dim XsectMem As Integer
 
 
         Dim YAffichg As Int32
         Dim XAffichg As Int32
 
         oldClip = Nothing
-        Dim RectAff As New Rectangle(0, 0, rect.Width, rect.Height)
 
         ' The previous clip is kept only when it is not empty, and it is restored only then.
         If Not g.IsClipEmpty Then
@@ -367,7 +363,6 @@ Public Class ZoneTexte
                 ' The height is recomputed from Interligne and run heights alone, and it sets the
                 ' step to the next line.
                 uneLgn.Height = uneLgn.Interligne
-                XsectMem = 0
 
                 For SuitePos As Integer = 0 To uneLgn.mSuite.Count - 1
                     unesuiteMot = uneLgn.mSuite(SuitePos)
@@ -391,10 +386,8 @@ Public Class ZoneTexte
 
                     uneSize = g.MeasureString(unesuiteMot.Mots, uneSt.TextFont)
                     uneLgn.Height = CInt(Math.Max(uneLgn.Height, uneSize.Height))
-                    XsectMem = CInt(XsectMem + (uneSize.Width + unesuiteMot.StartX))
 
                     'Dessin avec offset
-                    RectAff = New Rectangle(XAffichg, YAffichg, rect.Width - 4, CInt(uneSize.Height))
                     ' PosMotX and StartY come from MeasureZoneTexte, so a measure call must run
                     ' before drawing or runs land at stale or zero offsets.
                     Using Pinceau As New SolidBrush(uneSt.TextColor)
