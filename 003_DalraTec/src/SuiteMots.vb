@@ -1,7 +1,5 @@
 Option Explicit On
 
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement
-
 ''' <summary>
 ''' A run of words within one line. Its style may be Nothing, and then the line, section or zone
 ''' style applies.
