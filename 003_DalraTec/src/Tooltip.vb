@@ -5,7 +5,7 @@ End Enum
 
 ''' <summary>
 ''' A tooltip whose body is a ZoneTexte (mZoneTexte), with a title, colours, fonts and timing. It holds the
-''' settings its users give it; nothing in the code attaches it to a control yet.
+''' settings its users give it; nothing attaches it to a control.
 ''' </summary>
 Public Class Tooltip
 
