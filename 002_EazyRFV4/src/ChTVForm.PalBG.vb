@@ -13,7 +13,7 @@ Partial Public Class ChTVForm
         Dim GroupBtn As RegisControlLibrary.GradientButton
         Dim CurrentCanalTV As CanalTV_PALBG_Item
 
-        GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487038)
+        GroupBtnName = EncodedStrings.Table.GetString(487038)
 
         'Remise à 0 de tous les canaux
         For Each mItemCtrl In CanauxTVPALBGButtonsPan.Controls
@@ -26,7 +26,7 @@ Partial Public Class ChTVForm
                 GroupBtn.mImagesList(0).ImageDsp = False
                 GroupBtn.mImagesList(0).ImageMarginH = 0
                 GroupBtn.mImagesList(0).ImageMarginV = 0
-                ToolTip1.SetToolTip(GroupBtn, mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487046))
+                ToolTip1.SetToolTip(GroupBtn, EncodedStrings.Table.GetString(487046))
                 If Not CBool(GroupBtn.Tag) Then
                     GroupBtn.Tag = 0
                 End If
@@ -35,13 +35,13 @@ Partial Public Class ChTVForm
 
         'Mise en place des canaux PALBG
         For i = 2 To 9
-            GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487054) & CStr(i) & mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487064)
+            GroupBtnName = EncodedStrings.Table.GetString(487054) & CStr(i) & EncodedStrings.Table.GetString(487064)
             ' Channel i lives at index i - 2, so channel 2 is index 0 and channel 61 is index 59;
             ' the array needs at least 60 slots.
             CanauxTVPALBGChkBox(i - 2) = CanauxTVPALBGButtonsPan.Controls(GroupBtnName)
         Next
         For i = 10 To 61
-            GroupBtnName = mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487090) & CStr(i) & mcXXTcYbfkVqkTGt2n.wMWjpxsQTBJLDqPfNy.q83fSxBgcCU(487098)
+            GroupBtnName = EncodedStrings.Table.GetString(487090) & CStr(i) & EncodedStrings.Table.GetString(487098)
             CanauxTVPALBGChkBox(i - 2) = CanauxTVPALBGButtonsPan.Controls(GroupBtnName)
         Next
 

@@ -1,14 +1,5 @@
-' Stand-in for the program's hidden-string decoders: the strings behind the numbers are hidden and are not decoded
-' here; both look-ups return String.Empty.
-
-Namespace mcXXTcYbfkVqkTGt2n
-    Public Class wMWjpxsQTBJLDqPfNy
-        ' Stand-in: returns String.Empty for every number.
-        Public Shared Function q83fSxBgcCU(ByVal Index As Integer) As String
-            Return String.Empty
-        End Function
-    End Class
-End Namespace
+' Stand-in for the program's hidden-string decoder: the strings behind the numbers are hidden and are not decoded
+' here; the look-up returns String.Empty.
 
 Namespace EncodedStrings
     Public Class Table
