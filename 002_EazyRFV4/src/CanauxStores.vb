@@ -2,16 +2,14 @@
 ' (item i is channel i + 2, the list the options page saves, GlobalVariables.CanauxXXX) and a list
 ' of its official (PAL B/G), selected (PAL I) or masked (SECAM L) channels.
 
-Namespace SotFm0XuML3TUr1i4Z
-    Public Class LHVKATayhRN3JkN1fC
-        ''' <summary>Official PAL B/G channels (active zone).</summary>
-        Public Shared P87HAG0DcOY As New List(Of CanalTV_PALBG_Item)
-        ''' <summary>All PAL B/G channels.</summary>
-        Public Shared vCLHA7wpedk As List(Of CanalTV_PALBG_Item) = GlobalVariables.CanauxPALBG
-    End Class
-End Namespace
-
 Public Class CanauxData
+    Public Class PALBG
+        ''' <summary>Official PAL B/G channels (active zone).</summary>
+        Public Shared CanauxOfficiels As New List(Of CanalTV_PALBG_Item)
+        ''' <summary>All PAL B/G channels.</summary>
+        Public Shared CanauxListe As List(Of CanalTV_PALBG_Item) = GlobalVariables.CanauxPALBG
+    End Class
+
     Public Class PALI
         Public Shared CanauxSelection As New List(Of CanalTV_PALI_Item)
         Public Shared CanauxListe As List(Of CanalTV_PALI_Item) = GlobalVariables.CanauxPALI

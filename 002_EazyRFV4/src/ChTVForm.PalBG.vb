@@ -46,8 +46,8 @@ Partial Public Class ChTVForm
         Next
 
         'Détermination de la Zone Active du CH officiel
-        For i = 0 To SotFm0XuML3TUr1i4Z.LHVKATayhRN3JkN1fC.P87HAG0DcOY.Count - 1
-            CurrentCanalTV = SotFm0XuML3TUr1i4Z.LHVKATayhRN3JkN1fC.P87HAG0DcOY.Item(i)
+        For i = 0 To CanauxData.PALBG.CanauxOfficiels.Count - 1
+            CurrentCanalTV = CanauxData.PALBG.CanauxOfficiels.Item(i)
             ' A Canal outside 2 to 61 falls outside the array and throws.
             CanauxTVPALBGChkBox(CurrentCanalTV.Canal - 2).ForeColor = Color.White
             UpdateGlobalFontColor(CanauxTVPALBGChkBox(CurrentCanalTV.Canal - 2), Color.White)
@@ -55,7 +55,7 @@ Partial Public Class ChTVForm
 
         ' The list must hold at least 60 items, one per button index.
         For i = 0 To 59
-            CurrentCanalTV = SotFm0XuML3TUr1i4Z.LHVKATayhRN3JkN1fC.vCLHA7wpedk.Item(i)
+            CurrentCanalTV = CanauxData.PALBG.CanauxListe.Item(i)
             ' Indices 11 to 18 (channels 13 to 20) are never touched by either pass.
             If Not (i > 10 And i < 19) Then
                 If CurrentCanalTV.Selected Then
