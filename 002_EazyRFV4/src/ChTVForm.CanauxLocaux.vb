@@ -6,8 +6,8 @@ Partial Public Class ChTVForm
 
     Public CanauxTVChkBox() As RegisControlLibrary.GradientButton
 
-    Private WfgH1S8U2P9 As String
-    Private y3nH1riH54g As String
+    Private TagWinTextNTSC As String
+    Private TagWinTextPALBG As String
 
     Public InfosOptionsText As String
 
@@ -148,7 +148,7 @@ Partial Public Class ChTVForm
             TagWin.Text = Str(NbSel) & Langues.Courante.Texte(1462, "") & Str(NbTag1) & Langues.Courante.Texte(1463, "")
         End If
 
-        WfgH1S8U2P9 = TagWin.Text
+        TagWinTextNTSC = TagWin.Text
 
     End Sub
 
@@ -204,7 +204,7 @@ Partial Public Class ChTVForm
         End If
 
         ' Saved only when at least one channel is selected.
-        y3nH1riH54g = TagWin.Text
+        TagWinTextPALBG = TagWin.Text
 
     End Sub
 
