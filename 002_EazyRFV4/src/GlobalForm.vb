@@ -171,11 +171,11 @@ Partial Public Class GlobalForm
 
         ' on ne garde que les groupes en fonction ayant au moins une section à imprimer
         For RptGrpLoopIndex = 0 To mEzRFData.mGroupes.Count - 1
-            mGroupe = CType(mEzRFData.mGroupes(RptGrpLoopIndex), EzRFGrpData)
+            mGroupe = mEzRFData.mGroupes(RptGrpLoopIndex)
             If Not mGroupe.HorsFonction And mGroupe.GrpRapportPrintSelect Then
                 NbSectSelect = 0
                 For RptSectLoopIndex = 0 To mGroupe.mSections.Count - 1
-                    mSection = CType(mGroupe.mSections(RptSectLoopIndex), EzRFSectData)
+                    mSection = mGroupe.mSections(RptSectLoopIndex)
                     If Not mSection.HorsFonction And mSection.SectRapportPrintSelect Then
                         NbSectSelect += 1
                     End If

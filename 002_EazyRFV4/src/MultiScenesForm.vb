@@ -61,8 +61,8 @@ Partial Public Class MultiScenesForm
             undoData = mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1)
             ' The group and section are resolved before the redo so their timeline data can be
             ' used afterwards.
-            grpData = CType(mGlobalForm.GetGroupBand(undoData.CurrentGrpNdx), GlobalForm.GroupeBand).mEzRFGrpData
-            sectData = CType(mGlobalForm.GetSectionBand(grpData.GrpBnd, undoData.CurrentSectNdx), GlobalForm.SectionBand).mEzRFSectData
+            grpData = mGlobalForm.GetGroupBand(undoData.CurrentGrpNdx).mEzRFGrpData
+            sectData = mGlobalForm.GetSectionBand(grpData.GrpBnd, undoData.CurrentSectNdx).mEzRFSectData
         End If
         If mGlobalForm.UndoDataList(mGlobalForm.UndoIndexPos + 1).Command = 1023 Then
             bCmdPerm = True
