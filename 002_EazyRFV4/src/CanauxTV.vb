@@ -108,7 +108,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnNTSC
                 BtnNTSC.Selected = True
                 PanelNTSC.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalNTSC(My.Settings.CanalNTSC)) & Langues.Courante.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = NomCanalNTSC(My.Settings.CanalNTSC) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = True
 
             Case StandardVideo.PALBG
@@ -116,7 +116,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnPALBG
                 BtnPALBG.Selected = True
                 PanelPALBG.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALBG(My.Settings.CanalPALBG)) & Langues.Courante.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = NomCanalPALBG(My.Settings.CanalPALBG) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = False
 
             Case StandardVideo.PALI
@@ -124,7 +124,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnPALI
                 BtnPALI.Selected = True
                 PanelPALI.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalPALI(My.Settings.CanalPALI)) & Langues.Courante.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = NomCanalPALI(My.Settings.CanalPALI) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = False
 
             Case StandardVideo.SECAML
@@ -132,7 +132,7 @@ Partial Public Class CanauxTV
                 CurrentBtn = BtnSECAML
                 BtnSECAML.Selected = True
                 PanelSECAML.Visible = True
-                mOptionsForm.LabelInfos.Text = CStr(NomCanalSECAML(My.Settings.CanalSECAML)) & Langues.Courante.Texte(1740, "")
+                mOptionsForm.LabelInfos.Text = NomCanalSECAML(My.Settings.CanalSECAML) & Langues.Courante.Texte(1740, "")
                 BtnOptionsCanaux.Enabled = True
 
         End Select

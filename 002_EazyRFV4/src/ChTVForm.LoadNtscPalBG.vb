@@ -109,7 +109,7 @@ Partial Public Class ChTVForm
                     CanauxTVChkBox(Index).Refresh()
 
                     Try
-                        mGlobalForm.mCanauxTV_NTSC_ListLocal(Index).TooltipText = CStr(mCanauxTVDtDataTable(Index).TooltipText)
+                        mGlobalForm.mCanauxTV_NTSC_ListLocal(Index).TooltipText = mCanauxTVDtDataTable(Index).TooltipText
                     Catch ex As Exception
                         mGlobalForm.mCanauxTV_NTSC_ListLocal(Index).TooltipText = ""
                     End Try
@@ -196,7 +196,7 @@ Partial Public Class ChTVForm
                 CanauxTVPALBGChkBox(Index).Refresh()
 
                 Try
-                    mGlobalForm.mCanauxTV_PALBG_ListLocal(Index).TooltipText = CStr(mCanauxTVDtDataTable(Index).TooltipText)
+                    mGlobalForm.mCanauxTV_PALBG_ListLocal(Index).TooltipText = mCanauxTVDtDataTable(Index).TooltipText
                 Catch ex As Exception
                     mGlobalForm.mCanauxTV_PALBG_ListLocal(Index).TooltipText = ""
                 End Try
