@@ -1,6 +1,3 @@
-Imports System.Windows.Forms
-Imports System
-
 Partial Public Class ChTVForm
     Inherits System.Windows.Forms.Form
 
