@@ -17,7 +17,7 @@ namespace CBIOS4NET
 			// keep the process alive.
 			_end = false;
 			_doInvoke = new EventWaitHandle(false, EventResetMode.AutoReset);
-			_doResonse = new EventWaitHandle(false,EventResetMode.AutoReset);
+			_doResponse = new EventWaitHandle(false,EventResetMode.AutoReset);
 			_thread = new Thread(new ThreadStart(ThreadProc));
 			_thread.IsBackground = true;
 			_thread.Start();
@@ -52,11 +52,11 @@ namespace CBIOS4NET
 
 		object[] _invokeParams;
 
-		EventWaitHandle _doResonse = null;
+		EventWaitHandle _doResponse = null;
 
-		volatile Exception _resonseException;
+		volatile Exception _responseException;
 
-		object _resonseResult;
+		object _responseResult;
 
 		/// <summary>
 		/// Runs deleg on the worker thread and blocks until it finishes. Requests pass through one
@@ -69,12 +69,12 @@ namespace CBIOS4NET
 			System.Diagnostics.Trace.Assert(Thread.CurrentThread != _thread);
 			try
 			{
-				_resonseException = null;
+				_responseException = null;
 				_invokeDeleg = deleg;
 				_invokeParams = @params;
 				_doInvoke.Set();
-				_doResonse.WaitOne();
-				Exception exception = _resonseException;
+				_doResponse.WaitOne();
+				Exception exception = _responseException;
 				if (null != exception)
 				{
 					// Exceptions from the worker are thrown again on the calling thread, which
@@ -83,15 +83,15 @@ namespace CBIOS4NET
 				}
 				else
 				{
-					return _resonseResult;
+					return _responseResult;
 				}
 			}
 			finally
 			{
-				_resonseException = null;
+				_responseException = null;
 				_invokeDeleg = null;
 				_invokeParams = null;
-				_resonseResult = null;
+				_responseResult = null;
 			}
 		}
 
@@ -108,7 +108,7 @@ namespace CBIOS4NET
 					{
 						if (null != _invokeDeleg)
 						{
-							_resonseResult = _invokeDeleg.DynamicInvoke(_invokeParams);
+							_responseResult = _invokeDeleg.DynamicInvoke(_invokeParams);
 						}
 					}
 					catch (Exception e)
@@ -116,11 +116,11 @@ namespace CBIOS4NET
 						// DynamicInvoke wraps errors in TargetInvocationException, so the inner
 						// exception is kept as the real cause; an error of DynamicInvoke itself has
 						// no inner exception and is kept as it is.
-						_resonseException = e.InnerException ?? e;
+						_responseException = e.InnerException ?? e;
 					}
 					finally
 					{
-						_doResonse.Set();
+						_doResponse.Set();
 					}
 				}
 			}
@@ -142,10 +142,10 @@ namespace CBIOS4NET
 				_thread.Join();
 				_thread = null;
 				if (null != _doInvoke) _doInvoke.Close();
-				if (null != _doResonse) _doResonse.Close();
+				if (null != _doResponse) _doResponse.Close();
 				_thread = null;
 				_doInvoke = null;
-				_doResonse = null;
+				_doResponse = null;
 			}
 			
 		}
