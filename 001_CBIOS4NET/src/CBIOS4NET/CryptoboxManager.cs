@@ -435,11 +435,11 @@ namespace CBIOS4NET
             }
         }
 
-        private void FinilizeManager()
+        private void FinalizeManager()
         {
             if (_tc.InvokeRequired)
             {
-                _tc.Invoke(new __tc_Finilize_deleg(FinilizeManager), new object[0]);
+                _tc.Invoke(new __tc_Finalize_deleg(FinalizeManager), new object[0]);
                 return;
             }
             // The connection is closed before the library is shut down. Calling Finish first would
@@ -488,10 +488,10 @@ namespace CBIOS4NET
 
         private void ReleaseResources()
         {
-            // FinilizeManager itself uses _tc, so it runs only when there is a context.
+            // FinalizeManager itself uses _tc, so it runs only when there is a context.
             if (_tc != null)
             {
-                FinilizeManager();
+                FinalizeManager();
                 ((IDisposable)_tc).Dispose();
             }
         }
@@ -500,7 +500,7 @@ namespace CBIOS4NET
         {
             if (_tc != null)
             {
-                FinilizeManager();
+                FinalizeManager();
                 ((IDisposable)_tc).Dispose();
             }
         }
@@ -653,7 +653,7 @@ namespace CBIOS4NET
         private delegate void ConnectCoreDeleg(string server, ushort port);
         private delegate bool __tc_CheckServerPasswd_deleg(byte[] srvPass);
         private delegate void __tc_Disconnect_deleg();
-        private delegate void __tc_Finilize_deleg();
+        private delegate void __tc_Finalize_deleg();
         private delegate int __tc_GetConnTimeout_deleg(byte[] srvPass);
         private delegate NETCBIOSKeepAliveParams __tc_GetKeepAliveParams_deleg(byte[] srvPass);
         private delegate NETCBIOSConnectionInfo[] __tc_GetSessionList_deleg();
