@@ -30,7 +30,7 @@ namespace CBIOS4NET
             // the array length.
             if (count == -1)
             {
-                throw new CBIOSException(53);
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_NOT_INITIALIZED);
             }
             BoxHandle[] boxes = new BoxHandle[count];
             for (int i = 1; i <= count; i++)
@@ -426,12 +426,13 @@ namespace CBIOS4NET
             if (_tc.InvokeRequired)
             {
                 // Startup runs on the _tc thread, because native calls are bound to the thread
-                // that made them. A result of 53 throws; other results are accepted here.
+                // that made them. A result of CBIOSERR_NOT_INITIALIZED throws; other results are
+                // accepted here.
                 _tc.Invoke(new __tc_Init_deleg(InitManager), new object[0]);
             }
-            else if (NativeMethods.CBIOS_Startup() == 53u)
+            else if (NativeMethods.CBIOS_Startup() == (uint)CBIOSErrorCode.CBIOSERR_NOT_INITIALIZED)
             {
-                throw new CBIOSException(53);
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_NOT_INITIALIZED);
             }
         }
 
@@ -519,7 +520,7 @@ namespace CBIOS4NET
             int count = NativeMethods.CBIOS_ScanBoxes();
             if (count == -1)
             {
-                throw new CBIOSException(53);
+                throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_NOT_INITIALIZED);
             }
             BoxHandle[] boxes = new BoxHandle[count];
             for (int i = 1; i <= count; i++)

@@ -9,7 +9,7 @@ namespace CBIOS4NET
 		{
 			// Only rejects the case where both are null; a single null key or IV is accepted.
 			if(Key == null && IV == null)
-				throw new CBIOSException(3);
+				throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
         
 			_key = Key;
 			_IV  = IV;
@@ -21,17 +21,17 @@ namespace CBIOS4NET
 			set 
 			{
 				// Both setters accept only 16-byte arrays, or null while the other value is set, and
-				// throw CBIOSException with code 3 otherwise.
+				// throw CBIOSException with CBIOSERR_WRONG_PARAM otherwise.
 				if (value == null || value.Length==16)
 				{
 					byte[] iv = InitializationVector;
 					if(value == null && iv == null)
-						throw new CBIOSException(3);
+						throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
                     
 					_key = value;
 				}
 				else
-					throw new CBIOSException(3);
+					throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
 			}
 		}
 
@@ -43,12 +43,12 @@ namespace CBIOS4NET
 				if (value == null || value.Length ==16)
 				{
 					if(EncryptionKey == null && value == null)
-						throw new CBIOSException(3);
+						throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
                     
 					_IV = value;
 				}
 				else
-					throw new CBIOSException(3);
+					throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
 
 			}
 		}
@@ -57,7 +57,7 @@ namespace CBIOS4NET
 		void Validate(byte[] Key,byte[] IV)
 		{
 			if(Key == null && IV == null)
-				throw new CBIOSException(3);
+				throw new CBIOSException((int)CBIOSErrorCode.CBIOSERR_WRONG_PARAM);
 
 		}
 	}
