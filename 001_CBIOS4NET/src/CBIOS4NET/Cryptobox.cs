@@ -239,7 +239,7 @@ namespace CBIOS4NET
 		{
 			// Rounds the bit count up to whole 32-bit words, 4 bytes each, plus 4 bytes; e.g. 1024
 			// bits: 32 words * 4 + 4 = 132 bytes.
-			return ((keyBits+ (((uint)31UL))) >> 5) * ((uint) 4UL) + ((uint)4U);
+			return ((keyBits + 31) >> 5) * 4 + 4;
 		}
 
 

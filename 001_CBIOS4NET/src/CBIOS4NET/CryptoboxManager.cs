@@ -493,7 +493,7 @@ namespace CBIOS4NET
             if (_tc != null)
             {
                 FinalizeManager();
-                ((IDisposable)_tc).Dispose();
+                _tc.Dispose();
             }
         }
 
@@ -502,7 +502,7 @@ namespace CBIOS4NET
             if (_tc != null)
             {
                 FinalizeManager();
-                ((IDisposable)_tc).Dispose();
+                _tc.Dispose();
             }
         }
 

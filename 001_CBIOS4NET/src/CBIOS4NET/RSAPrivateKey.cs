@@ -65,11 +65,11 @@ namespace CBIOS4NET
 		internal void Save(CBIOS_RSA_PRIVATE_KEY* pKey)
 		{
 			*(int*)pKey =(int)_bits;
-			IntPtr pyExp = (IntPtr)((IntPtr)pKey+1028);
+			IntPtr pyExp = (IntPtr)pKey + 1028;
 			Marshal.Copy(_exponent, 0, pyExp, _exponent.Length);
-			IntPtr pM = (IntPtr)((IntPtr)pKey+4);
+			IntPtr pM = (IntPtr)pKey + 4;
 			Marshal.Copy(_modulus, 0, pM, _modulus.Length);
-			IntPtr pyxExp= (IntPtr)((IntPtr)pKey+516);
+			IntPtr pyxExp= (IntPtr)pKey + 516;
 			Marshal.Copy(_publicExponent, 0, pyxExp, _publicExponent.Length);
 
 			// Both rows of primes are written, row y starting at offset 1540 + 256*y; arrays wider
@@ -100,7 +100,7 @@ namespace CBIOS4NET
 
 			}
 
-			IntPtr pyC = (IntPtr)((IntPtr)pKey+2564);
+			IntPtr pyC = (IntPtr)pKey + 2564;
 			Marshal.Copy(_coefficient, 0, pyC, _coefficient.Length);
 		}
 	}

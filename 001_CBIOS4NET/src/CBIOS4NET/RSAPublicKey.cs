@@ -28,9 +28,9 @@ namespace CBIOS4NET
 		{
 
 			*(int*)pKey =(int)_bits;
-			IntPtr pyM = (IntPtr)((IntPtr)pKey+516);
+			IntPtr pyM = (IntPtr)pKey + 516;
 			Marshal.Copy(_exponent, 0, pyM, _exponent.Length);
-			IntPtr pM = (IntPtr)((IntPtr)pKey+4);
+			IntPtr pM = (IntPtr)pKey + 4;
 			Marshal.Copy(_modulus, 0, pM, _modulus.Length);
 		}
       
