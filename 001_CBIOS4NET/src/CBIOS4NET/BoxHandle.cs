@@ -70,10 +70,7 @@ namespace CBIOS4NET
 		{
 			if (tc.InvokeRequired)
 			{
-				object[] @params = new object[2];
-				@params[0] = tc;
-				@params[1] = wAppID;
-				tc.Invoke(new __tc_OpenCore_tc_wAppID_deleg(OpenCore), @params);
+				tc.Invoke(new __tc_OpenCore_tc_wAppID_deleg(OpenCore), new object[] { tc, wAppID });
 				return;
 			}
 

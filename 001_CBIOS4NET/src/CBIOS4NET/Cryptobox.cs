@@ -159,8 +159,7 @@ namespace CBIOS4NET
 		{
 			if (_tc.InvokeRequired)
 			{
-				object[] @params = new object[0];
-				return (bool)_tc.Invoke(new __tc_Lock_deleg(Lock), @params);
+				return (bool)_tc.Invoke(new __tc_Lock_deleg(Lock), new object[0]);
 			}
 
 			// Any earlier lock is released first, so calling Lock twice does not fail. Only the
@@ -176,8 +175,7 @@ namespace CBIOS4NET
 		{
 			if (_tc.InvokeRequired)
 			{
-				object[] @params = new object[0];
-				_tc.Invoke(new __tc_Unlock_deleg(Unlock), @params);
+				_tc.Invoke(new __tc_Unlock_deleg(Unlock), new object[0]);
 				return;
 			}
 
@@ -191,8 +189,7 @@ namespace CBIOS4NET
 		{
 			if (_tc.InvokeRequired)
 			{
-				object[] @params = new object[0];
-				_tc.Invoke(new __tc_Logout_deleg(Logout), @params);
+				_tc.Invoke(new __tc_Logout_deleg(Logout), new object[0]);
 				return;
 			}
 
@@ -251,8 +248,7 @@ namespace CBIOS4NET
 		{
 			if (_tc.InvokeRequired)
 			{
-				object[] @params = new object[0];
-				_tc.Invoke(new __tc_FinalizeBox_deleg(FinalizeBox), @params);
+				_tc.Invoke(new __tc_FinalizeBox_deleg(FinalizeBox), new object[0]);
 				return;
 			}
 
