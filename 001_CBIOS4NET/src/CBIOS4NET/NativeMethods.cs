@@ -80,19 +80,19 @@ namespace CBIOS4NET
         internal delegate void CBIOSNotifyCallback(int notificationsCount, int type);
 
         /// <summary>
-        /// Buffers handed to native code: fe allocates, delete and ff free.
+        /// Buffers handed to native code: AllocNative allocates them and FreeNative frees them.
         /// </summary>
-        internal static void* fe(uint size)
+        internal static void* AllocNative(uint size)
         {
             return (void*)Marshal.AllocHGlobal((int)size);
         }
 
-        internal static void delete(byte* p)
+        internal static void FreeNative(byte* p)
         {
             Marshal.FreeHGlobal((IntPtr)p);
         }
 
-        internal static void ff(IntPtr p)
+        internal static void FreeNative(IntPtr p)
         {
             Marshal.FreeHGlobal(p);
         }

@@ -67,7 +67,7 @@ namespace DataProtection
             key->KeyLength = _keyValue.Length;
             // The native buffer allocated here belongs to the struct until FreeMem releases it.
             // Each Save needs exactly one FreeMem.
-            void* vp = NativeMethods.fe((uint)_keyValue.Length);
+            void* vp = NativeMethods.AllocNative((uint)_keyValue.Length);
             key->KeyValue = new IntPtr(vp);
             IntPtr p = new IntPtr(vp);
             Marshal.Copy(_keyValue, 0, p, _keyValue.Length);
@@ -77,7 +77,7 @@ namespace DataProtection
             // This frees the buffer from the pointer slot and zeroes the length. The pointer slot
             // itself is left as it was, so a second FreeMem on the same struct would free it
             // again.
-            NativeMethods.ff(key->KeyValue);
+            NativeMethods.FreeNative(key->KeyValue);
             key->KeyLength = 0;
         }
     }

@@ -22,7 +22,7 @@ namespace CBIOS4NET.RFP
         internal unsafe byte* get_data()
         {
             // An empty Value asks the allocator for 0 bytes. The copy then writes nothing.
-            void* vp = NativeMethods.fe((uint)Value.Length);
+            void* vp = NativeMethods.AllocNative((uint)Value.Length);
             _data = (byte*)vp;
             IntPtr p = new IntPtr(vp);
             Marshal.Copy(Value, 0, p, Value.Length);
@@ -37,7 +37,7 @@ namespace CBIOS4NET.RFP
         {
             if (_data != null)
             {
-                NativeMethods.delete(_data);
+                NativeMethods.FreeNative(_data);
                 _data = null;
             }
         }
@@ -93,7 +93,7 @@ namespace CBIOS4NET.RFP
             {
                 if (_data != null)
                 {
-                    NativeMethods.delete(_data);
+                    NativeMethods.FreeNative(_data);
                     _data = null;
                 }
             }
