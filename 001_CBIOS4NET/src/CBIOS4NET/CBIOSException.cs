@@ -67,12 +67,6 @@ namespace CBIOS4NET
 
 
 
-		void destructor()
-		{
-
-
-		}
-
 		/// <summary>
 		/// Every wrapper call passes the native return value through here: zero means success and
 		/// is returned, anything else throws.

@@ -117,10 +117,6 @@ namespace CBIOS4NET
 			}
 		}
 
-		void destructor() 
-		{
-		}
-
 		private delegate uint __tc_GetOffset_deleg();
 		private delegate RAM __tc_GetRamNumber_deleg();
 		private delegate void __tc_SetName_deleg(string value);

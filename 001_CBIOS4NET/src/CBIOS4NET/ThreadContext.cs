@@ -127,10 +127,6 @@ namespace CBIOS4NET
 
 		}
 
-		private void destructor()
-		{
-		}
-
 		private void CloseThread()
 		{
 			if (null != _thread)

@@ -75,12 +75,6 @@ namespace DataProtection
 
 
 
-		void destructor()
-		{
-
-
-		}
-
 		/// <summary>
 		/// Turns a native status into control flow: zero passes through as zero, any other value is
 		/// thrown as a DPException carrying that code.
