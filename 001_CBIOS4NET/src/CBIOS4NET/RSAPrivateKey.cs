@@ -65,12 +65,12 @@ namespace CBIOS4NET
 		internal void Save(CBIOS_RSA_PRIVATE_KEY* pKey)
 		{
 			*(int*)pKey =(int)_bits;
-			IntPtr pyExp = (IntPtr)pKey + 1028;
-			Marshal.Copy(_exponent, 0, pyExp, _exponent.Length);
-			IntPtr pM = (IntPtr)pKey + 4;
-			Marshal.Copy(_modulus, 0, pM, _modulus.Length);
-			IntPtr pyxExp= (IntPtr)pKey + 516;
-			Marshal.Copy(_publicExponent, 0, pyxExp, _publicExponent.Length);
+			IntPtr pExponent = (IntPtr)pKey + 1028;
+			Marshal.Copy(_exponent, 0, pExponent, _exponent.Length);
+			IntPtr pModulus = (IntPtr)pKey + 4;
+			Marshal.Copy(_modulus, 0, pModulus, _modulus.Length);
+			IntPtr pPublicExponent = (IntPtr)pKey + 516;
+			Marshal.Copy(_publicExponent, 0, pPublicExponent, _publicExponent.Length);
 
 			// Both rows of primes are written, row y starting at offset 1540 + 256*y; arrays wider
 			// than 256 are skipped without any error, leaving that area unwritten.
@@ -100,8 +100,8 @@ namespace CBIOS4NET
 
 			}
 
-			IntPtr pyC = (IntPtr)pKey + 2564;
-			Marshal.Copy(_coefficient, 0, pyC, _coefficient.Length);
+			IntPtr pCoefficient = (IntPtr)pKey + 2564;
+			Marshal.Copy(_coefficient, 0, pCoefficient, _coefficient.Length);
 		}
 	}
 }

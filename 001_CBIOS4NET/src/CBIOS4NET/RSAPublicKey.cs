@@ -28,10 +28,10 @@ namespace CBIOS4NET
 		{
 
 			*(int*)pKey =(int)_bits;
-			IntPtr pyM = (IntPtr)pKey + 516;
-			Marshal.Copy(_exponent, 0, pyM, _exponent.Length);
-			IntPtr pM = (IntPtr)pKey + 4;
-			Marshal.Copy(_modulus, 0, pM, _modulus.Length);
+			IntPtr pExponent = (IntPtr)pKey + 516;
+			Marshal.Copy(_exponent, 0, pExponent, _exponent.Length);
+			IntPtr pModulus = (IntPtr)pKey + 4;
+			Marshal.Copy(_modulus, 0, pModulus, _modulus.Length);
 		}
       
 
