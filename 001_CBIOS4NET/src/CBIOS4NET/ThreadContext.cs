@@ -100,9 +100,9 @@ namespace CBIOS4NET
 		{
 			while (!_end)
 			{
-				// Returning from wait (-1 = no timeout) also happens on shutdown; the null
+				// Returning from the wait (no timeout) also happens on shutdown; the null
 				// delegate check then lets the loop see _end and exit.
-				if (_doInvoke.WaitOne(-1, true))
+				if (_doInvoke.WaitOne(Timeout.Infinite, true))
 				{
 					try
 					{
